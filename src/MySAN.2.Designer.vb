@@ -1,0 +1,62 @@
+Partial Friend Class MySAN
+    Inherits System.Windows.Forms.Form
+#Region "Windows Form Designer generated code "
+    Public WithEvents Diskmanagement As System.Windows.Forms.Button
+    Public WithEvents refresh_general As System.Windows.Forms.Button
+    Public WithEvents targetRemoveButton As System.Windows.Forms.Button
+    Public WithEvents targetAddButton As System.Windows.Forms.Button
+    Public WithEvents _targetsListView_ColumnHeader_1 As System.Windows.Forms.ColumnHeader
+    Public WithEvents _targetsListView_ColumnHeader_2 As System.Windows.Forms.ColumnHeader
+    Public WithEvents _targetsListView_ColumnHeader_3 As System.Windows.Forms.ColumnHeader
+    Public WithEvents _targetsListView_ColumnHeader_4 As System.Windows.Forms.ColumnHeader
+    Public WithEvents targetsListView As System.Windows.Forms.ListView
+    Public WithEvents Label14 As System.Windows.Forms.Label
+    Public WithEvents _availableTargetsFrame_4 As System.Windows.Forms.GroupBox
+    Public WithEvents refresh1 As System.Windows.Forms.Button
+    Public WithEvents SettingButton As System.Windows.Forms.Button
+    Public WithEvents _AdapterListView_ColumnHeader_1 As System.Windows.Forms.ColumnHeader
+    Public WithEvents _AdapterListView_ColumnHeader_2 As System.Windows.Forms.ColumnHeader
+    Public WithEvents _AdapterListView_ColumnHeader_3 As System.Windows.Forms.ColumnHeader
+    Public WithEvents AdapterListView As System.Windows.Forms.ListView
+    Public WithEvents List1 As System.Windows.Forms.ListBox
+    Public WithEvents AdapterLabel As System.Windows.Forms.Label
+    Public WithEvents _connectionSettingFrame_0 As System.Windows.Forms.GroupBox
+    Public WithEvents _assignedTargetsListView_ColumnHeader_1 As System.Windows.Forms.ColumnHeader
+    Public WithEvents _assignedTargetsListView_ColumnHeader_2 As System.Windows.Forms.ColumnHeader
+    Public WithEvents _assignedTargetsListView_ColumnHeader_3 As System.Windows.Forms.ColumnHeader
+    Public WithEvents _assignedTargetsListView_ColumnHeader_4 As System.Windows.Forms.ColumnHeader
+    Public WithEvents assignedTargetsListView As System.Windows.Forms.ListView
+    Public WithEvents Label22 As System.Windows.Forms.Label
+    Public WithEvents _assignedTargetsFrame_3 As System.Windows.Forms.GroupBox
+    Public WithEvents offradio As System.Windows.Forms.RadioButton
+    Public WithEvents onRadio As System.Windows.Forms.RadioButton
+    Public WithEvents onImage As System.Windows.Forms.PictureBox
+    Public WithEvents offImage As System.Windows.Forms.PictureBox
+    Public WithEvents Label3 As System.Windows.Forms.Label
+    Public WithEvents Label2 As System.Windows.Forms.Label
+    Public WithEvents _mysanStatusframe_1 As System.Windows.Forms.GroupBox
+    Public WithEvents addHostButton As System.Windows.Forms.Button
+    Public WithEvents Remove As System.Windows.Forms.Button
+    Public WithEvents _hostListView_ColumnHeader_1 As System.Windows.Forms.ColumnHeader
+    Public WithEvents hostListView As System.Windows.Forms.ListView
+    Public WithEvents List2 As System.Windows.Forms.ListBox
+    Public WithEvents Label21 As System.Windows.Forms.Label
+    Public WithEvents _configuredHostsFrame_2 As System.Windows.Forms.GroupBox
+    Public WithEvents Command3 As System.Windows.Forms.Button
+    Public WithEvents hostDropDown As System.Windows.Forms.ComboBox
+    Public WithEvents Label16 As System.Windows.Forms.Label
+    Public WithEvents Label15 As System.Windows.Forms.Label
+    Public WithEvents _accessControlFrame_5 As System.Windows.Forms.GroupBox
+    Public WithEvents Cancelbutton_Renamed As System.Windows.Forms.Button
+    Public WithEvents Okbutton As System.Windows.Forms.Button
+    Public WithEvents mysanTabStrip As AxComctlLib.AxTabStrip
+    Public WithEvents Label13 As System.Windows.Forms.Label
+    Public WithEvents aboutframe As Microsoft.VisualBasic.Compatibility.VB6.GroupBoxArray
+    Public WithEvents accessControlFrame As Microsoft.VisualBasic.Compatibility.VB6.GroupBoxArray
+    Public WithEvents assignedTargetsFrame As Microsoft.VisualBasic.Compatibility.VB6.GroupBoxArray
+    Public WithEvents availableTargetsFrame As Microsoft.VisualBasic.Compatibility.VB6.GroupBoxArray
+    Public WithEvents configuredHostsFrame As Microsoft.VisualBasic.Compatibility.VB6.GroupBoxArray
+    Public WithEvents connectionSettingFrame As Microsoft.VisualBasic.Compatibility.VB6.GroupBoxArray
+    Public WithEvents mysanStatusframe As Microsoft.VisualBasic.Compatibility.VB6.GroupBoxArray
+#End Region 
+End Class
