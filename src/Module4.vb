@@ -79,8 +79,6 @@ Module Module4
 	''' destination.
 	''' </summary>
 	Public Declare Sub CopyMemory Lib "kernel32" Alias "RtlMoveMemory" (ByVal Destination As Object, ByVal Source As Object, ByVal Length As Long)
-	Public Declare Auto Function GetAdaptersInfo Lib "Iphlpapi.dll" (ByVal AdapterInfoBuffer() As Byte, ByRef size As Integer) As Integer
-    Declare Function GetNetworkParams Lib "IPHlpApi.dll" (ByRef FixedInfo As Object, ByRef pOutBufLen As Integer) As Integer
 
     ''' <summary>
     ''' Both native calls use the same two-step pattern. The first call passes zero length to learn
@@ -93,7 +91,7 @@ Module Module4
         Dim FixedInfo As FIXED_INFO
         Dim i, Size As Integer
         Dim NumInt As Short
-        Dim sVBuffer() As String
+        Dim sVBuffer() As Byte
         Dim nextptr As Integer
         Dim FIPtr As Object
         Dim AddrStr As String
@@ -115,7 +113,7 @@ Module Module4
                 ReDim sVBuffer((i - 1))
                 Size = 0
 
-                Size = GetNetworkParams(sVBuffer(0), i)
+                Size = GetNetworkParams(sVBuffer, i)
 
                 If Size = 0 Then
                     CopyMemory(FixedInfo, sVBuffer(0), i)

@@ -110,15 +110,11 @@ Partial Friend Class MySAN
     Private LANConnection As Shell32.FolderItem
     Private MysanSelectedHost As String
 
-    Private Declare Sub InitCommonControls Lib "comctl32.dll" ()
     Private Declare Function GetVersionEx Lib "kernel32" Alias "GetVersionExA" (ByRef lpVersionInformation As Object) As Integer
     Private Declare Function RegCloseKey Lib "advapi32.dll" (ByVal hKey As Integer) As Integer
     Private Declare Function RegConnectRegistry Lib "advapi32.dll" Alias "RegConnectRegistryA" (ByVal lpMachineName As String, ByVal hKey As Integer, ByRef phkResult As Integer) As Integer
     Private Declare Function RegOpenKeyEx Lib "advapi32.dll" Alias "RegOpenKeyExA" (ByVal hKey As Integer, ByVal lpSubKey As String, ByVal ulOptions As Integer, ByVal samDesired As Integer, ByRef phkResult As Integer) As Integer
     Private Declare Function RegQueryValueEx Lib "advapi32.dll" Alias "RegQueryValueExA" (ByVal hKey As Integer, ByVal lpValueName As String, ByVal lpReserved As Integer, ByRef lpType As Integer, ByRef lpData As Object, ByRef lpcbData As Integer) As Integer
-    <System.Runtime.InteropServices.DllImport("Iphlpapi.dll", EntryPoint:="GetAdaptersInfo", CharSet:=System.Runtime.InteropServices.CharSet.Auto, SetLastError:=True)> _
-    Public Shared Function GetAdaptersInfo(ByVal AdapterInfoBuffer As Byte(), ByRef size As Integer) As Integer
-    End Function
     Private Declare Function ShellExecute Lib "Shell32.dll" Alias "ShellExecuteA" (ByVal hWnd As Integer, ByVal ipoperation As String, ByVal ipfile As String, ByVal ipParameters As String, ByVal ipdirectory As String, ByVal nshowcmd As Integer) As Integer
     Private Declare Function WinExec Lib "kernel32" (ByVal lpCmdLine As String, ByVal nCmdShow As Short) As Short
     Private Declare Function GetDriveType Lib "kernel32" Alias "GetDriveTypeA" (ByVal nDrive As String) As Integer

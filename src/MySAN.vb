@@ -9,7 +9,6 @@ Imports Microsoft.Win32
 Partial Friend Class MySAN
 	Inherits System.Windows.Forms.Form
 
-	Private Const SYNCHRONIZE As Integer = 1048576
 
 	Private Sub Diskmanagement_ClientSizeChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Diskmanagement.ClientSizeChanged
 	End Sub
@@ -254,14 +253,14 @@ L0:
 		Dim nextAddrs As MySAN.IPAddrString
 		Dim pIPInfo As MySAN.IPInterfaceInfo
 		Dim pIPInfobuffer() As Byte
-		MySAN.LibWrap.GetInterfaceInfo(Nothing, buffer_size)
+		GetInterfaceInfo(Nothing, buffer_size)
 		If Not errors = 0 And Not errors = 111 Then
 			MsgBox("Error invoking GetInterfaceInfo()  : " & errors)
 			Exit Sub
 		End If
 		ReDim pIPInfobuffer(buffer_size)
 		pIPInfo = New MySAN.IPInterfaceInfo()
-		errors = MySAN.LibWrap.GetInterfaceInfo(pIPInfobuffer, buffer_size)
+		errors = GetInterfaceInfo(pIPInfobuffer, buffer_size)
 		If Not CBool(errors) Then
 		Else
 			MsgBox("Error Value from GetInterfaceInfo(): " & errors)
@@ -287,13 +286,13 @@ L0:
 
 		' A query with a Nothing buffer only reports the needed size. 111 (ERROR_BUFFER_OVERFLOW)
 		' is the expected reply and is not treated as a failure.
-		errors = MySAN.LibWrap.GetNetworkParams(Nothing, buffer_size)
+		errors = GetNetworkParams(Nothing, buffer_size)
 		If Not errors = 0 And Not errors = 111 Then
 			MsgBox("Error invoking GetNetworkParams() : " & errors)
 			Exit Sub
 		End If
 		ReDim newbufferWIN(buffer_size)
-		errors = MySAN.LibWrap.GetNetworkParams(newbufferWIN, buffer_size)
+		errors = GetNetworkParams(newbufferWIN, buffer_size)
 		If errors Then
 			MsgBox("Error invoking GetNetworkParams() " & errors)
 			Exit Sub
@@ -307,7 +306,7 @@ L0:
 			nextPointer1 = nextAddr2.NextPointer
 		Loop
 		buffer_size = 0
-		errors = MySAN.LibWrap.GetAdaptersInfo(Nothing, buffer_size)
+		errors = GetAdaptersInfo(Nothing, buffer_size)
 		If Not errors = 0 And Not errors = 111 Then
 			MsgBox("GetAdaptersInfo failed with error : " & errors)
 			Exit Sub
@@ -315,7 +314,7 @@ L0:
 		End If
 		ReDim newbuffer(buffer_size)
 		networkInfo = New MySAN.IPAdapterInfo()
-		errors = MySAN.LibWrap.GetAdaptersInfo(newbuffer, buffer_size)
+		errors = GetAdaptersInfo(newbuffer, buffer_size)
 		If errors Then
 			MsgBox("GetAdaptersInfo failed with error  : " & errors)
 			Exit Sub
@@ -443,8 +442,8 @@ L0:
 
 		Next i
 		buffer_size = 0
-		MySAN.LibWrap.GetInterfaceInfo(Nothing, buffer_size)
-		errors = MySAN.LibWrap.GetInterfaceInfo(pIPInfobuffer, buffer_size)
+		GetInterfaceInfo(Nothing, buffer_size)
+		errors = GetInterfaceInfo(pIPInfobuffer, buffer_size)
 	End Sub
 	'UPGRADE_WARNING: Event targetsListView.Click may fire when form is initialized. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="88B12AE1-6DE0-48A0-86F1-60C0686C026A"'
 	Private Sub targetsListView_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles targetsListView.Click

@@ -128,9 +128,6 @@ Partial Friend Class MySAN
     End Structure
     Structure LibWrap
         Dim LibWrapInteger As Integer
-        Public Declare Auto Function GetNetworkParams Lib "Iphlpapi.dll" (ByVal PFixedInfoBuffer() As Byte, ByRef size As Integer) As Integer
-        Public Declare Auto Function GetAdaptersInfo Lib "Iphlpapi.dll" (ByVal PAdapterInfoBuffer() As Byte, ByRef size As Integer) As Integer
-        Public Declare Auto Function GetInterfaceInfo Lib "Iphlpapi.dll" (ByVal PIfTableBuffer() As Byte, ByRef size As Integer) As Integer
 
 
         ''' <summary>

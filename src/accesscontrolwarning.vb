@@ -66,12 +66,12 @@ Public Class accesscontrolwarning
         If previous <> "None" Then
             ' The library key is the host name, a space, then the focused target's first character
             ' in lower case: host srv1 and item "Disk2" give "srv1 d". A focused item must exist.
-            OldHostName = previous & " " & LCase(Trim(Left(MySAN.targetsListView.FocusedItem.Text, 1)))
+            OldHostName = previous & " " & LCase(Trim(Microsoft.VisualBasic.Left(MySAN.targetsListView.FocusedItem.Text, 1)))
             result = rm_access(OldHostName)
             log = result.ToString
         End If
         If selection <> "None" Then
-            NewHostName = MySAN.hostDropDown.Text & " " & LCase(Trim(Left(MySAN.targetsListView.FocusedItem.Text, 1)))
+            NewHostName = MySAN.hostDropDown.Text & " " & LCase(Trim(Microsoft.VisualBasic.Left(MySAN.targetsListView.FocusedItem.Text, 1)))
             ' log stays "0" when there was no previous host, so access is granted only if nothing
             ' was removed or rm_access returned 0.
             If log = 0 Then

@@ -1,0 +1,62 @@
+' Test helpers: the stand-in machine's state, the program's main window (its My.Forms default
+' instance, as the program's code uses it), and message boxes answered so that none is left waiting.
+Imports Mibenix.My
+
+Friend Module Machine
+    Friend Const ServiceName As String = "Mibenix MySAN"
+
+    Friend Function ConfFile(ByVal name As String) As String
+        Using key As RegistryKey = Registry.LocalMachine.OpenSubKey("SOFTWARE\Mibenix Data Systems, Inc.\mysan")
+            Return Path.Combine(CStr(key.GetValue("ConfFilesDir")), name)
+        End Using
+    End Function
+
+    Friend Sub WriteLines(ByVal name As String, ByVal ParamArray lines As String())
+        File.WriteAllText(ConfFile(name), String.Concat(lines.Select(Function(line) line & vbCrLf)))
+    End Sub
+
+    ' A fresh machine: the installer's configuration files, with the given lines, and the service
+    ' stopped.
+    Friend Sub Reset(Optional ByVal serverIP As String = "", Optional ByVal targets As String() = Nothing, Optional ByVal initiators As String() = Nothing)
+        WriteLines("mysan.conf", "ServerIP=" & serverIP)
+        WriteLines("targets.conf", If(targets, {}))
+        WriteLines("initiators.conf", If(initiators, {}))
+        Module1.ServiceStop("", ServiceName)
+    End Sub
+
+    ' The main window, shown and enabled; its Load runs at the first call.
+    Friend Function Main() As MySAN
+        Dim form As MySAN = MyProject.Forms.MySAN
+        If Not form.Visible Then form.Show()
+        form.Enabled = True
+        Return form
+    End Function
+
+    ' Shows the tab with this caption, or rebuilds it when it is showing already.
+    Friend Sub ShowTab(ByVal caption As String)
+        Dim strip As AxComctlLib.AxTabStrip = Main().mysanTabStrip
+        Dim index As Integer = {"General", "Hosts", "Targets", "About"}.ToList().IndexOf(caption)
+        If strip.SelectedIndex = index Then
+            Main().refresh1.PerformClick()
+        Else
+            strip.SelectedIndex = index
+        End If
+    End Sub
+
+    ' Runs the action and closes each message box it shows; returns their captions.
+    Friend Function Answering(ByVal action As Action) As List(Of String)
+        Dim shown As New List(Of String)
+        Using timer As New Timer With {.Interval = 50}
+            AddHandler timer.Tick,
+                Sub()
+                    For Each box As Form In System.Windows.Forms.Application.OpenForms.Cast(Of Form).Where(Function(f) f.GetType().Name = "MessageBoxForm").ToList()
+                        shown.Add(box.Text)
+                        box.Close()
+                    Next
+                End Sub
+            timer.Start()
+            action()
+        End Using
+        Return shown
+    End Function
+End Module
