@@ -10,4 +10,4 @@ trap 'rm -rf "$state"' EXIT
 export MONO_REGISTRY_PATH="$state/registry" MONO_IOMAP=all
 cd tests/bin/Debug/net48
 HOME="$state/home" mono Stubs.exe "$state"
-HOME="$state/home" xvfb-run -a mono "$runner" Mibenix.Tests.dll -parallel none -noshadow
+HOME="$state/home" xvfb-run -a mono --debug "$runner" Mibenix.Tests.dll -parallel none -noshadow

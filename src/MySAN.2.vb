@@ -519,8 +519,9 @@ Errorhandler2:
     End Sub
 
     Private Sub offradio_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles offradio.Click
-        ' Clicking off while it is already checked does nothing.
-        If sender.checked = True Then Exit Sub
+        ' Clicking off while On is not checked does nothing. Mono's radio button turns Off over before
+        ' Click even with AutoCheck off, so On is read, and Off is set back.
+        If Not onRadio.Checked Then offradio.Checked = True : Exit Sub
         ' Cancel is made the focused and default button, so pressing Enter in the dialog does not
         ' confirm stopping.
         Mibenix.ServiceNotify.ActiveControl = Mibenix.ServiceNotify.ServiceCancel
@@ -533,7 +534,8 @@ Errorhandler2:
     End Sub
 
     Private Sub onRadio_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles onRadio.Click
-        offradio.Checked = False
+        ' On is no longer checked when the Checked change has already refused the start.
+        If onRadio.Checked Then offradio.Checked = False
         ' The checks are run explicitly here, even when the Checked change has already raised the
         ' handler. A single click can therefore run them twice.
         onRadio_CheckedChanged(Me.onRadio, New System.EventArgs())
@@ -563,6 +565,7 @@ Errorhandler2:
             If Not File.Exists((mysanRegistryValue & "\targets.conf")) Then
                 keyDeny = MsgBox("Mibenix MySAN Service cannot be started. Please add Target before starting the service.", MsgBoxStyle.Information)
                 offradio.Checked = True
+                onRadio.Checked = False
                 Exit Sub
             End If
             'Check whether any target is configured; if no target is
@@ -572,6 +575,7 @@ Errorhandler2:
             If EOF(1) Then
                 keyDeny = MsgBox("Mibenix MySAN Service cannot be started. Please add Target before starting the service.", MsgBoxStyle.Information)
                 offradio.Checked = True
+                onRadio.Checked = False
                 FileClose(1)
                 Exit Sub
             End If
@@ -586,6 +590,7 @@ Errorhandler2:
                 If textcheck = 0 Then
                     keyDeny = MsgBox("Mibenix MySAN Service cannot be started. Please add Target before starting the service.", MsgBoxStyle.Information)
                     offradio.Checked = True
+                    onRadio.Checked = False
                     FileClose(1)
                     Exit Sub
                 End If
@@ -594,6 +599,7 @@ Errorhandler2:
                 If textcheck = False Then
                     keyDeny = MsgBox("Mibenix MySAN Service cannot be started. Please add Target before starting the service.", MsgBoxStyle.Information)
                     offradio.Checked = True
+                    onRadio.Checked = False
                     FileClose(1)
                     Exit Sub
                 End If
@@ -604,6 +610,7 @@ Errorhandler2:
                 If initiatorcomp <> 0 Then
                     keyDeny = MsgBox("Mibenix MySAN Service cannot be started. Targets may not be available.", MsgBoxStyle.Information)
                     offradio.Checked = True
+                    onRadio.Checked = False
                     FileClose(1)
                     Exit Sub
                 End If

@@ -353,6 +353,7 @@ exit1:
             AdapterListView.Items(current_index).Checked = False
             GlobalAdapterCheckVariable = False
             SettingButton.Enabled = False
+            Exit Sub
         Else
             AdapterListView.Items(current_index).Selected = True
             GlobalAdapterCheckVariable = True
@@ -390,7 +391,7 @@ exit1:
             mysanstring(item) = current_item_value
         Next
         FileOpen(3, mysanRegistryValue & "\mysan.conf", OpenMode.Output, , OpenShare.Default)
-        For array_count = 0 To item
+        For array_count = 0 To item - 1
             PrintLine(3, mysanstring(array_count))
         Next
 
@@ -454,6 +455,7 @@ errcallexit:
         SettingButton.Enabled = True
         GlobalAdapterCheckVariable = False
         On Error GoTo error_handler
+        mysan_loop = 0
         FileOpen(2, mysanRegistryValue & "\mysan.conf", OpenMode.Input, , OpenShare.Default)
         Do While (Not EOF(2))
             Dim in_the_array As Object
@@ -475,7 +477,7 @@ errcallexit:
             mysanstring(item) = current_item_value
         Next
         FileOpen(3, mysanRegistryValue & "\mysan.conf", OpenMode.Output, , OpenShare.Default)
-        For array_count = 0 To item
+        For array_count = 0 To item - 1
             PrintLine(3, mysanstring(array_count))
         Next
 

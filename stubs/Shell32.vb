@@ -66,3 +66,17 @@ Namespace Shell32
         End Sub
     End Class
 End Namespace
+
+' Stand-in for shell32.dll's ShellExecute: the desktop's handler for files and URLs is a host
+' program, so the request (verb and file or URL) is reported on standard output.
+Namespace Stubs
+    Public Module Shell32Dll
+        ' Any value above 32 means success.
+        Private Const Done As Integer = 33
+
+        Public Function ShellExecute(ByVal hWnd As Integer, ByVal ipoperation As String, ByVal ipfile As String, ByVal ipParameters As String, ByVal ipdirectory As String, ByVal nshowcmd As Integer) As Integer
+            Console.WriteLine("ShellExecute: " & If(ipoperation, "open") & " " & ipfile)
+            Return Done
+        End Function
+    End Module
+End Namespace

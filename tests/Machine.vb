@@ -24,9 +24,13 @@ Friend Module Machine
         Module1.ServiceStop("", ServiceName)
     End Sub
 
+    Friend Function Forms() As MyProject.MyForms
+        Return MyProject.Forms
+    End Function
+
     ' The main window, shown and enabled; its Load runs at the first call.
     Friend Function Main() As MySAN
-        Dim form As MySAN = MyProject.Forms.MySAN
+        Dim form As MySAN = Forms.MySAN
         If Not form.Visible Then form.Show()
         form.Enabled = True
         Return form
@@ -42,6 +46,25 @@ Friend Module Machine
             strip.SelectedIndex = index
         End If
     End Sub
+
+    ' Raises a control's event as the user would, through its protected On<event> method.
+    Friend Sub Raise(ByVal control As Control, ByVal eventName As String, Optional ByVal args As EventArgs = Nothing)
+        control.GetType().GetMethod("On" & eventName, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).
+            Invoke(control, {If(args, New MouseEventArgs(MouseButtons.Left, 1, 1, 1, 0))})
+    End Sub
+
+    ' What the action writes on standard output.
+    Friend Function Reported(ByVal action As Action) As String
+        Dim output As New StringWriter
+        Dim standard As TextWriter = Console.Out
+        Console.SetOut(output)
+        Try
+            action()
+        Finally
+            Console.SetOut(standard)
+        End Try
+        Return output.ToString()
+    End Function
 
     ' Runs the action and closes each message box it shows; returns their captions.
     Friend Function Answering(ByVal action As Action) As List(Of String)
