@@ -731,7 +731,7 @@ reports_error:
 		' null) plus the closing null. Trim then drops the unused spaces after it.
 		mybuf = Space(105)
 
-		If (Me.GetLogicalDriveStrings(Len(mybuf), mybuf) <> 0) Then
+		If (GetLogicalDriveStrings(Len(mybuf), mybuf) <> 0) Then
 
 			GetDriveString = Trim(mybuf)
 		Else

@@ -434,7 +434,7 @@ L0:
 				Else
 					GlobalAdapterCheckVariable = True
 					AdapterListView.Items(i).SubItems.Insert(2, New System.Windows.Forms.ListViewItem.ListViewSubItem(Nothing, net_hostname_match(i)))
-					GlobalAdapterCheckVariable = True
+					GlobalAdapterCheckVariable = False
 
 				End If
 

@@ -9,11 +9,6 @@ Friend Class Warning
 	Inherits System.Windows.Forms.Form
 	Dim ch As String
 	Private Declare Function SHFormatDrive Lib "Shell32.dll" (ByVal hWnd As Integer, ByVal Drive As Short, ByVal fmtID As Short, ByVal Options As Short) As Integer
-	''' <summary>
-	''' The stdcall name "_add_target@4" means the function takes 4 bytes of arguments, which is one
-	''' pointer for the ByRef string.
-	''' </summary>
-	Private Declare Function add_target Lib "mysan.dll" Alias "_add_target@4" (ByRef X As String) As Short
     ''' <summary>
     ''' Cancel clears and hides the name dialog and returns control to the main window with
     ''' hostDropDown disabled.

@@ -47,9 +47,6 @@ Public Class accesscontrolwarning
     End Sub
 
 
-    Private Declare Ansi Function rm_access Lib "mysan.dll" Alias "_rm_access@4" (ByRef X As String) As Short
-
-    Private Declare Ansi Function add_access Lib "mysan.dll" Alias "_add_access@4" (ByRef X As String) As Short
 
     Private Sub OKButton_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles OKButton.Click
 

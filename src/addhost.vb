@@ -10,10 +10,6 @@ Imports Microsoft.VisualBasic.Compatibility
 Friend Class AddHost
 	Inherits System.Windows.Forms.Form
     Dim host_found As Boolean
-    ''' <summary>
-    ''' A return of 0 is taken as success. Any other value leaves the host list unchanged.
-    ''' </summary>
-    Private Declare Function add_init Lib "mysan.dll" Alias "_add_init@4" (ByVal x As String) As Short
     Private Sub CancelButton_Renamed_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles CancelButton_Renamed.Click
 
         ' Undo the disabling done while the dialog was open, and clear the name so the next

@@ -16,7 +16,6 @@ Friend Class removewarning
     ' rm_init.MODULE - deletes a host
     ' rm_target.MODULE - deletes a target
     '--------------------------------------------------------------------------------------------
-    Private Declare Function rm_init Lib "mysan.dll" Alias "_rm_init@4" (ByVal X As String) As Short
     Private Declare Function rm_target Lib "mysan.dll" Alias "_rm_target@4" (ByVal X As String) As Short
 
     '--------------------------------------------------------------------------------------------

@@ -1,7 +1,9 @@
 Public Class GeneralTests
-    ' The first adapter row with an address, after a fresh start of the General tab.
+    ' The first adapter row with an address, after the General tab was rebuilt from a list with
+    ' no adapter checked.
     Private Function AddressRow() As ListViewItem
         Reset()
+        ShowTab("General")
         ShowTab("General")
         Return Main().AdapterListView.Items.Cast(Of ListViewItem).First(Function(item) item.SubItems(2).Text <> "Network Unplugged")
     End Function

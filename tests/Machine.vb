@@ -11,6 +11,13 @@ Friend Module Machine
         End Using
     End Function
 
+    ' The folder that setup maps the drive letter to.
+    Friend Function Kernel32DriveFolder(ByVal letter As String) As String
+        Using key As RegistryKey = Registry.LocalMachine.OpenSubKey("SYSTEM\MountedDevices")
+            Return CStr(key.GetValue("\DosDevices\" & letter & ":"))
+        End Using
+    End Function
+
     Friend Sub WriteLines(ByVal name As String, ByVal ParamArray lines As String())
         File.WriteAllText(ConfFile(name), String.Concat(lines.Select(Function(line) line & vbCrLf)))
     End Sub
@@ -22,29 +29,27 @@ Friend Module Machine
         WriteLines("targets.conf", If(targets, {}))
         WriteLines("initiators.conf", If(initiators, {}))
         Module1.ServiceStop("", ServiceName)
+        Forms.MySAN.Enabled = True
     End Sub
 
     Friend Function Forms() As MyProject.MyForms
         Return MyProject.Forms
     End Function
 
-    ' The main window, shown and enabled; its Load runs at the first call.
+    ' The main window, shown; its Load runs at the first call.
     Friend Function Main() As MySAN
         Dim form As MySAN = Forms.MySAN
         If Not form.Visible Then form.Show()
-        form.Enabled = True
         Return form
     End Function
 
-    ' Shows the tab with this caption, or rebuilds it when it is showing already.
+    ' Shows the tab with this caption, as the user picks it; a tab showing already is left and
+    ' picked again, so that it is rebuilt.
     Friend Sub ShowTab(ByVal caption As String)
         Dim strip As AxComctlLib.AxTabStrip = Main().mysanTabStrip
         Dim index As Integer = {"General", "Hosts", "Targets", "About"}.ToList().IndexOf(caption)
-        If strip.SelectedIndex = index Then
-            Main().refresh1.PerformClick()
-        Else
-            strip.SelectedIndex = index
-        End If
+        If strip.SelectedIndex = index Then strip.SelectedIndex = If(index = 3, 0, 3)
+        strip.SelectedIndex = index
     End Sub
 
     ' Raises a control's event as the user would, through its protected On<event> method.
