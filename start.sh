@@ -7,6 +7,7 @@ cd "$(dirname "$0")"
 dotnet build src/Mibenix.vbproj -nologo -v q
 state="$PWD/.state"
 out="$PWD/src/bin/Debug/net48"
+export PATH="$out:$PATH"
 export MONO_REGISTRY_PATH="$state/registry" MONO_IOMAP=all
 HOME="$state/home" mono "$out/Stubs.exe" "$state"
 cd "$out"

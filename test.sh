@@ -9,5 +9,6 @@ state=$(mktemp -d)
 trap 'rm -rf "$state"' EXIT
 export MONO_REGISTRY_PATH="$state/registry" MONO_IOMAP=all
 cd tests/bin/Debug/net48
+export PATH="$PWD:$PATH"
 HOME="$state/home" mono Stubs.exe "$state"
 HOME="$state/home" xvfb-run -a mono --debug "$runner" Mibenix.Tests.dll -parallel none -noshadow

@@ -74,8 +74,8 @@ Friend Class Warning
 		' the volume whose Name is "E:\".
 		fd = UCase(fdrive) & ":\\"
 		ch = "."
-		' "." in the moniker names the local computer.
-		SWbemServices = GetObject("winmgmts:\\" & ch & "\root\cimv2")
+		' "." names the local computer.
+		SWbemServices = CreateObject("WbemScripting.SWbemLocator").ConnectServer(ch, "root\cimv2")
 		Drives = SWbemServices.ExecQuery("Select * from Win32_Volume")
 		Drives = SWbemServices.ExecQuery("Select * from Win32_Volume Where Name = '" & fd & "'")
 		For	Each Target In Drives

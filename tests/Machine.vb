@@ -29,8 +29,17 @@ Friend Module Machine
         WriteLines("targets.conf", If(targets, {}))
         WriteLines("initiators.conf", If(initiators, {}))
         Module1.ServiceStop("", ServiceName)
+        Registry.CurrentUser.CreateSubKey(ExplorerPolicies).DeleteValue("NoDrives", False)
         Forms.MySAN.Enabled = True
     End Sub
+
+    ' Named as the program names it: Mono's registry keeps a key named with a closing backslash
+    ' apart from the same key named without it.
+    Friend Const ExplorerPolicies As String = "SOFTWARE\Microsoft\Windows\CurrentVersion\Policies\Explorer\"
+
+    Friend Function NoDrives() As Object
+        Return Registry.CurrentUser.OpenSubKey(ExplorerPolicies).GetValue("NoDrives")
+    End Function
 
     Friend Function Forms() As MyProject.MyForms
         Return MyProject.Forms
