@@ -11,4 +11,8 @@ export MONO_REGISTRY_PATH="$state/registry" MONO_IOMAP=all
 cd tests/bin/Debug/net48
 export PATH="$PWD:$PATH"
 HOME="$state/home" mono Stubs.exe "$state"
-HOME="$state/home" xvfb-run -a mono --debug "$runner" Mibenix.Tests.dll -parallel none -noshadow
+HOME="$state/home" timeout 900 xvfb-run -a mono --debug "$runner" Mibenix.Tests.dll -parallel none -noshadow | tee "$state/run.log"
+status=${PIPESTATUS[0]}
+# xunit's summary as a plain closing line.
+awk '/ Total: /{gsub(",", ""); print $3 - $5 - $7 - $9 " passed, " $5 + $7 " failed, " $9 " skipped"}' "$state/run.log"
+exit "$status"

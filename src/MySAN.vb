@@ -9,7 +9,6 @@ Imports Microsoft.Win32
 Partial Friend Class MySAN
 	Inherits System.Windows.Forms.Form
 
-
 	Private Sub Diskmanagement_ClientSizeChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Diskmanagement.ClientSizeChanged
 	End Sub
 	Sub Targets_drive_found()

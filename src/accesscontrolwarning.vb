@@ -47,7 +47,6 @@ Public Class accesscontrolwarning
     End Sub
 
 
-
     Private Sub OKButton_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles OKButton.Click
 
         Dim NewHostName As Object

@@ -10,6 +10,7 @@ Namespace Stubs
     Public Module Iphlpapi
         Private Const ERROR_BUFFER_OVERFLOW As Integer = 111
         Private Const ERROR_INSUFFICIENT_BUFFER As Integer = 122
+        Private Const ERROR_NO_DATA As Integer = 232
 
         <StructLayout(LayoutKind.Sequential, CharSet:=CharSet.Ansi)>
         Private Structure IP_ADDR_STRING
@@ -138,7 +139,7 @@ Namespace Stubs
             Dim adapterSize As Integer = Marshal.SizeOf(GetType(IP_ADAPTER_INFO))
             Dim addrSize As Integer = Marshal.SizeOf(GetType(IP_ADDR_STRING))
             Dim needed As Integer = nics.Count * adapterSize + extra * addrSize
-            If nics.Count = 0 Then Return 232 ' ERROR_NO_DATA
+            If nics.Count = 0 Then Return ERROR_NO_DATA
             If PAdapterInfoBuffer Is Nothing OrElse size < needed OrElse PAdapterInfoBuffer.Length < needed Then
                 size = needed
                 Return ERROR_BUFFER_OVERFLOW
