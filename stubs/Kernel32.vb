@@ -49,10 +49,15 @@ Namespace Stubs
             Dim folder As String = DriveFolder(lpDirectoryName)
             If folder Is Nothing Then Return 0
             ' The mount point with the longest path that holds the folder.
+            Dim inside As String = folder.TrimEnd("/"c) & "/"
             Dim holder As DriveInfo = Nothing
+            Dim holderRoot As String = ""
             For Each drive As DriveInfo In DriveInfo.GetDrives()
                 Dim root As String = drive.RootDirectory.FullName.TrimEnd("/"c) & "/"
-                If (folder.TrimEnd("/"c) & "/").StartsWith(root, StringComparison.Ordinal) AndAlso (holder Is Nothing OrElse root.Length > holder.RootDirectory.FullName.TrimEnd("/"c).Length + 1) Then holder = drive
+                If inside.StartsWith(root, StringComparison.Ordinal) AndAlso root.Length > holderRoot.Length Then
+                    holder = drive
+                    holderRoot = root
+                End If
             Next
             lpFreeBytesAvailableToCaller = holder.AvailableFreeSpace
             lpTotalNumberOfBytes = holder.TotalSize
