@@ -40,6 +40,8 @@ Partial Friend Class MySAN
             Dim dropdownmatch As String
             ' An empty fourth column marks a target that can be added but not removed, and a
             ' filled one the reverse.
+            ' Mono raises MouseDown before it focuses the clicked row; Windows has focused it already.
+            If targetsListView.GetItemAt(e.X, e.Y) IsNot Nothing Then targetsListView.FocusedItem = targetsListView.GetItemAt(e.X, e.Y)
             dropdownmatch = targetsListView.FocusedItem.SubItems(3).Text
             Dim targetchecking As String
             Dim targetlength As Integer

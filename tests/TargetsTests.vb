@@ -207,4 +207,19 @@ Public Class TargetsTests
 
         Assert.Equal({"D:\ Data1 data", "E:\ Data2 "}, Rows())
     End Sub
+
+    <Fact>
+    Public Sub A_click_on_a_row_after_a_rebuild_shows_that_row()
+        Reset(targets:={"backup=BLOCKDEV@E"}, initiators:={"alpha=:", "beta=:BLOCKDEV@E"})
+        ShowTab("Targets")
+        Main().refresh_general.PerformClick()
+
+        ' Mono raises MouseDown with no row focused yet.
+        Dim row As Drawing.Rectangle = Main().targetsListView.Items(1).Bounds
+        Raise(Main().targetsListView, "MouseDown", New MouseEventArgs(MouseButtons.Left, 1, row.X + 5, row.Y + row.Height \ 2, 0))
+
+        Assert.False(Main().targetAddButton.Enabled)
+        Assert.True(Main().targetRemoveButton.Enabled)
+        Assert.Equal("beta", Main().hostDropDown.Text)
+    End Sub
 End Class
