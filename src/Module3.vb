@@ -10,10 +10,10 @@ Imports Microsoft.VisualBasic.Compatibility
 Module Module3
     Private Declare Function CreatePipe Lib "kernel32" (ByRef phReadPipe As Integer, ByRef phWritePipe As Integer, ByRef lpPipeAttributes As SECURITY_ATTRIBUTES, ByVal nSize As Integer) As Integer
     Private Declare Sub GetStartupInfo Lib "kernel32" Alias "GetStartupInfoA" (ByRef lpStartupInfo As STARTUPINFO)
-    Private Declare Function CreateProcess Lib "kernel32" Alias "CreateProcessA" (ByVal lpApplicationName As String, ByVal lpCommandLine As String, ByRef lpProcessAttributes As Object, ByRef lpThreadAttributes As Object, ByVal bInheritHandles As Integer, ByVal dwCreationFlags As Integer, ByRef lpEnvironment As Object, ByVal lpCurrentDriectory As String, ByRef lpStartupInfo As STARTUPINFO, ByRef lpProcessInformation As PROCESS_INFORMATION) As Integer
+    Private Declare Function CreateProcess Lib "kernel32" Alias "CreateProcessA" (ByVal lpApplicationName As String, ByVal lpCommandLine As String, ByRef lpProcessAttributes As SECURITY_ATTRIBUTES, ByRef lpThreadAttributes As SECURITY_ATTRIBUTES, ByVal bInheritHandles As Integer, ByVal dwCreationFlags As Integer, ByVal lpEnvironment As Integer, ByVal lpCurrentDriectory As String, ByRef lpStartupInfo As STARTUPINFO, ByRef lpProcessInformation As PROCESS_INFORMATION) As Integer
     Private Declare Function SetWindowText Lib "user32" Alias "SetWindowTextA" (ByVal hwnd As Integer, ByVal lpString As String) As Integer
-    Private Declare Function ReadFile Lib "kernel32" (ByVal hFile As Integer, ByRef lpBuffer As Object, ByVal nNumberOfBytesToRead As Integer, ByRef lpNumberOfBytesRead As Integer, ByRef lpOverlapped As Object) As Integer
-    Private Declare Function SendMessage Lib "user32" Alias "SendMessageA" (ByVal hwnd As Integer, ByVal wMsg As Integer, ByVal wparam As Integer, ByRef lParam As Object) As Integer
+    Private Declare Function ReadFile Lib "kernel32" (ByVal hFile As Integer, ByRef lpBuffer As Byte, ByVal nNumberOfBytesToRead As Integer, ByRef lpNumberOfBytesRead As Integer, ByVal lpOverlapped As Integer) As Integer
+    Private Declare Function SendMessage Lib "user32" Alias "SendMessageA" (ByVal hwnd As Integer, ByVal wMsg As Integer, ByVal wparam As Integer, ByRef lParam As Byte) As Integer
     Private Declare Function CloseHandle Lib "kernel32" (ByVal hObject As Integer) As Integer
     Private Const STARTF_USESHOWWINDOW As Short = &H1s
     Private Const STARTF_USESTDHANDLES As Short = &H100s
@@ -103,7 +103,10 @@ Module Module3
             End With
             Dim processcreat As Integer
             ' bInheritHandles is True so the child receives the pipe's write end.
-            processcreat = CreateProcess(Nothing, cmdLine, sec1, sec2, True, 0, System.DBNull.Value, Nothing, s, i)
+            processcreat = CreateProcess(Nothing, cmdLine, sec1, sec2, True, 0, 0, Nothing, s, i)
+            ' ReadFile reports the end of output only once every write handle is closed,
+            ' including the parent's copy.
+            ret = CloseHandle(hWritePipe)
             If processcreat Then
                 ret = SetWindowText(objTarget.hwnd, "")
                 Do
@@ -124,12 +127,9 @@ Module Module3
                         ret = CloseHandle(i.hProcess)
                         Exit Do
                     End If
-                    ' ReadFile reports the end of output only once every write handle is closed,
-                    ' including the parent's copy.
-                    ret = CloseHandle(hWritePipe)
                 Loop
-                ret = CloseHandle(hReadPipe)
             End If
+            ret = CloseHandle(hReadPipe)
         End If
     End Sub
 End Module
