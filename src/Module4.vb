@@ -54,7 +54,7 @@ Module Module4
 		<VBFixedString(MAX_ADAPTER_NAME_LENGTH),System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.ByValArray, SizeConst:=MAX_ADAPTER_NAME_LENGTH)> Public AdapterName() As Char
 		<VBFixedString(MAX_ADAPTER_DESCRIPTION_LENGTH),System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.ByValArray, SizeConst:=MAX_ADAPTER_DESCRIPTION_LENGTH)> Public Description() As Char
 		Dim AddressLength As Integer
-		<VBFixedArray(MAX_ADAPTER_ADDRESS_LENGTH - 1)> Public Address() As Byte
+		<VBFixedArray(MAX_ADAPTER_ADDRESS_LENGTH - 1),System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.ByValArray, SizeConst:=MAX_ADAPTER_ADDRESS_LENGTH)> Public Address() As Byte
 		Dim Index As Integer
 		Dim Type As Integer
 		Dim DhcpEnabled As Integer
@@ -76,9 +76,15 @@ Module Module4
 	
 	''' <summary>
 	''' Copies Length bytes with no size check, so Length must not exceed either the source or the
-	''' destination.
+	''' destination. Each structure and source form has its own overload, so that the structure is
+	''' passed by reference and a pointer held in an Integer is passed as that address.
 	''' </summary>
-	Public Declare Sub CopyMemory Lib "kernel32" Alias "RtlMoveMemory" (ByVal Destination As Object, ByVal Source As Object, ByVal Length As Long)
+	Public Declare Sub CopyMemory Lib "kernel32" Alias "RtlMoveMemory" (ByRef Destination As FIXED_INFO, ByRef Source As Byte, ByVal Length As Long)
+	Public Declare Sub CopyMemory Lib "kernel32" Alias "RtlMoveMemory" (ByRef Destination As IP_ADDR_STRING, ByVal Source As Integer, ByVal Length As Long)
+	Public Declare Sub CopyMemory Lib "kernel32" Alias "RtlMoveMemory" (ByRef Destination As IP_ADDR_STRING, ByRef Source As IP_ADDR_STRING, ByVal Length As Long)
+	Public Declare Sub CopyMemory Lib "kernel32" Alias "RtlMoveMemory" (ByRef Destination As IP_ADAPTER_INFO, ByVal Source() As Byte, ByVal Length As Long)
+	Public Declare Sub CopyMemory Lib "kernel32" Alias "RtlMoveMemory" (ByRef Destination As IP_ADAPTER_INFO, ByRef Source As IP_ADAPTER_INFO, ByVal Length As Long)
+	Public Declare Sub CopyMemory Lib "kernel32" Alias "RtlMoveMemory" (ByRef Destination As IP_ADAPTER_INFO, ByVal Source As Integer, ByVal Length As Long)
 
     ''' <summary>
     ''' Both native calls use the same two-step pattern. The first call passes zero length to learn
@@ -103,7 +109,7 @@ Module Module4
         Info = New IP_ADAPTER_INFO
         i = 0
 
-        FIPtr = 0
+        FIPtr = Nothing
 
         Size = GetNetworkParams(FIPtr, i)
 
@@ -116,7 +122,7 @@ Module Module4
                 Size = GetNetworkParams(sVBuffer, i)
 
                 If Size = 0 Then
-                    CopyMemory(FixedInfo, sVBuffer(0), i)
+                    CopyMemory(FixedInfo, sVBuffer(0), System.Runtime.InteropServices.Marshal.SizeOf(FixedInfo))
 
                     nextptr = FixedInfo.DnsServerList.Next_Renamed
                     ' The DNS servers form a linked list that ends when the Next pointer is zero.
@@ -151,10 +157,10 @@ Module Module4
                         ReDim AdapterInfo(OutBufLen - 1)
                         Size = GetAdaptersInfo(AdapterInfo, OutBufLen)
                         If Size = 0 Then
-                            CopyMemory(Info, AdapterInfo, OutBufLen)
+                            CopyMemory(Info, AdapterInfo, System.Runtime.InteropServices.Marshal.SizeOf(Info))
                             Adapter = Info.Next_Renamed
                             Do
-                                CopyMemory(CurrInfo, Info, OutBufLen)
+                                CopyMemory(CurrInfo, Info, System.Runtime.InteropServices.Marshal.SizeOf(CurrInfo))
                                 ' Types not listed here leave Type_Renamed holding the previous
                                 ' adapter's text.
                                 Select Case CurrInfo.Type
@@ -212,7 +218,7 @@ Module Module4
 
                                 ' The loop ends when the adapter's Next pointer is zero.
                                 Adapter = CurrInfo.Next_Renamed
-                                If Adapter Then CopyMemory(Info, Adapter, OutBufLen)
+                                If Adapter Then CopyMemory(Info, Adapter, System.Runtime.InteropServices.Marshal.SizeOf(Info))
 
                             Loop While Adapter
                         End If
