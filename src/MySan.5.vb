@@ -131,16 +131,16 @@ Partial Friend Class MySAN
 
 
         ''' <summary>
-        ''' These CopyMemory declarations share one entry point and differ only in parameter types,
-        ''' so each structure gets its own overload. The size passed must not exceed the destination
-        ''' structure.
+        ''' These CopyMemory declarations share one entry point, kernel32's RtlMoveMemory, and differ
+        ''' only in parameter types, so each structure gets its own overload. The size passed must not
+        ''' exceed the destination structure.
         ''' </summary>
-        Public Declare Auto Sub CopyMemoryFixedInfo Lib "Kernel32.dll" Alias "CopyMemory" (<Runtime.InteropServices.Out()> ByVal dest As FixedInfoDetails, ByVal source() As Byte, ByVal size As Integer)
-        Public Declare Auto Sub CopyMemoryIPAddrString Lib "Kernel32.dll" Alias "CopyMemory" (ByRef dest As IPAddrString, ByVal source As System.IntPtr, ByVal size As Integer)
-        Public Declare Auto Sub CopyMemoryIPAdapterInfo Lib "Kernel32.dll" Alias "CopyMemory" (ByRef dest As IPAdapterInfo, ByVal source() As Byte, ByVal size As Integer)
-        Public Declare Auto Sub CopyMemoryIPAdapterInfoP Lib "Kernel32.dll" Alias "CopyMemory" (ByRef dest As IPAdapterInfo, ByVal source As System.IntPtr, ByVal size As Integer)
-        Public Declare Auto Sub CopyMemoryInt Lib "Kernel32.dll" Alias "CopyMemory" (ByRef dest As Integer, ByRef source As Byte, ByVal size As Integer)
-        Public Declare Auto Sub CopyMemoryIPAdapterIndexMap Lib "Kernel32.dll" Alias "CopyMemory" (ByRef dest As IPAdapterIndexMap, ByRef source As Byte, ByVal size As Integer)
+        Public Declare Auto Sub CopyMemoryFixedInfo Lib "Kernel32.dll" Alias "RtlMoveMemory" (<Runtime.InteropServices.Out()> ByRef dest As FixedInfoDetails, ByVal source() As Byte, ByVal size As Integer)
+        Public Declare Auto Sub CopyMemoryIPAddrString Lib "Kernel32.dll" Alias "RtlMoveMemory" (ByRef dest As IPAddrString, ByVal source As System.IntPtr, ByVal size As Integer)
+        Public Declare Auto Sub CopyMemoryIPAdapterInfo Lib "Kernel32.dll" Alias "RtlMoveMemory" (ByRef dest As IPAdapterInfo, ByVal source() As Byte, ByVal size As Integer)
+        Public Declare Auto Sub CopyMemoryIPAdapterInfoP Lib "Kernel32.dll" Alias "RtlMoveMemory" (ByRef dest As IPAdapterInfo, ByVal source As System.IntPtr, ByVal size As Integer)
+        Public Declare Auto Sub CopyMemoryInt Lib "Kernel32.dll" Alias "RtlMoveMemory" (ByRef dest As Integer, ByRef source As Byte, ByVal size As Integer)
+        Public Declare Auto Sub CopyMemoryIPAdapterIndexMap Lib "Kernel32.dll" Alias "RtlMoveMemory" (ByRef dest As IPAdapterIndexMap, ByRef source As Byte, ByVal size As Integer)
         Public Declare Auto Function IpReleaseAddress Lib "Iphlpapi.dll" (ByRef AdapterInfo As IPAdapterIndexMap) As Integer
         Public Declare Auto Function IpRenewAddress Lib "Iphlpapi.dll" (ByRef AdapterInfo As IPAdapterIndexMap) As Integer
     End Structure
