@@ -400,6 +400,7 @@ exit1:
         Exit Sub
 errcallexit:
         If Err.Number > 0 Then
+            FileClose(2)
             FileClose(3)
             errcall(Err.Number)
         End If
@@ -440,8 +441,8 @@ errcallexit:
             AdapterListView.Items(j).Selected = False
             GlobalAdapterCheckVariable = False
         Next
-        ' Only "Network Unplugged" is refused here; the click handler also refuses "DHCP enabled".
-        If ipaddress = "Network Unplugged" Then
+        ' Rows showing these two texts are refused, as in the click handler.
+        If ipaddress = "DHCP enabled" Or ipaddress = "Network Unplugged" Then
             GlobalAdapterCheckVariable = True
             AdapterListView.Items(index).Checked = False
             AdapterListView.Items(index).Selected = False
