@@ -197,7 +197,12 @@ Partial Friend Class MySAN
         For i = 0 To itemIndex
 
             'To remove the error message  for the configured targets
+            ' The previous drive's error, if any, is cleared first, so that this drive's errors are
+            ' handled too.
+            On Error GoTo -1
             On Error GoTo ErrorHandler
+            ' A drive with no line in targets.conf shows no label.
+            targetLabel = ""
             Dim diskset As Object
             FileOpen(1, mysanRegistryValue & "\targets.conf", OpenMode.Input)
             While Not EOF(1)
@@ -221,13 +226,13 @@ Partial Friend Class MySAN
             FileClose(1)
 ErrorHandler:
 
-            ' ErrorHandler is also reached by falling through after FileClose(1). Only error 53
-            ' (file not found) closes the file here.
-            If Err.Number = 53 Then FileClose(1)
+            ' ErrorHandler is also reached by falling through after FileClose(1). Any error, such as
+            ' 53 (file not found) or a line without "@", closes the file here.
+            If Err.Number > 0 Then FileClose(1)
             chrVolumename = initiatorTable(i) & ":\"
             GetDiskFreeSpaceEx(chrVolumename, FreeBytes, totalSizeGB, Used)
             ' The size column is derived from the second value returned above, not from FreeBytes.
-            FreeSpace = Math.Round(totalSizeGB / 107365937.8, 2)
+            FreeSpace = Math.Round(totalSizeGB / 107374182.4, 2)
             Call rgbGetVolume(chrVolumename, SerialNumberBuffer, volumeBuffer)
             usedSpace = SerialNumberBuffer
             ' A drive that reports zero size, or that the call could not read, is listed as
@@ -236,7 +241,7 @@ ErrorHandler:
 
                 ' The percentage is scaled by 1000 here and scaled back at the rounding step
                 ' further down.
-                usedPercent = (totalSizeGB * 1000 - Used * 1000) / 107494896
+                usedPercent = (totalSizeGB * 1000 - Used * 1000) / 107374182.4
                 ' This must run before FreeSpace is divided by 10 below. Moving it after that step
                 ' would change the percentage tenfold.
                 usedPercent = Math.Round((usedPercent * 100) / (FreeSpace))
@@ -437,8 +442,8 @@ Errorhandler2:
 
     End Sub
     ''' <summary>
-    ''' Returns True only when every character is a digit or "." is intended. Empty text returns
-    ''' False, because the result is only set inside the loop.
+    ''' Returns True only when every character is a digit or ".". Empty text returns False, because
+    ''' the result is only set inside the loop.
     ''' </summary>
     Private Function aplha1(ByRef txt As String) As Boolean
         'To check only alphanumeric characters with dot(".") only
@@ -446,7 +451,7 @@ Errorhandler2:
         Dim a As Short
         For a = 1 To Len(txt)
             value = Mid(txt, a, 1)
-            If (value >= 0 And value <= 9) Or value = "." Then
+            If (value >= "0" And value <= "9") Or value = "." Then
                 aplha1 = True
             Else
                 aplha1 = False

@@ -407,7 +407,7 @@ reports_error:
             refresh_general.Visible = False
             Call initar()
 
-            If hostListView.Items.Count < 0 Then
+            If hostListView.Items.Count = 0 Then
                 hostListView.Enabled = False
             Else
                 hostListView.Enabled = True
