@@ -508,7 +508,7 @@ reports_error:
                                 ' the text before "=" (host1) becomes the host. A later matching
                                 ' line overwrites an earlier one. A line with nothing after "@",
                                 ' including an empty line, makes substr(1) raise an error and
-                                ' jumps to targets_read_error.
+                                ' jumps to targets_read_error, which closes the file.
                                 substr = SplitTbl(Item1, "@") 'Take the line perform split API on the string
                                 itemcount2 = itemcount - 1 'Get count of items take 1 from the number of items
                                 regbootdrive_code = StrComp(boot_drive_code, Trim(Microsoft.VisualBasic.Left(substr(1), 1)), Microsoft.VisualBasic.CompareMethod.Text)
@@ -523,6 +523,7 @@ reports_error:
 targets_read_error:
                         If Err.Number > 0 Then
                             rt_max = False
+                            FileClose(1)
                         End If
 
                         Totctr4 = 0
@@ -534,7 +535,7 @@ targets_read_error:
                         ' Only a return of exactly 1 gives a size. A return of 0 shows
                         ' "Unformatted", and any other value leaves Totctr4 at 0, shown as "0 GB".
                         If rtnValue = 1 Then
-                            Totctr4 = Math.Round(TotalBytes / 1073659378.0, 2)
+                            Totctr4 = Math.Round(TotalBytes / 1073741824.0, 2)
                         ElseIf rtnValue = 0 Then
                             Totctr4 = "Unformatted"
                         End If

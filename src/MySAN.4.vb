@@ -42,6 +42,8 @@ Partial Friend Class MySAN
             ' filled one the reverse.
             ' Mono raises MouseDown before it focuses the clicked row; Windows has focused it already.
             If targetsListView.GetItemAt(e.X, e.Y) IsNot Nothing Then targetsListView.FocusedItem = targetsListView.GetItemAt(e.X, e.Y)
+            ' A press below the rows before any row was focused leaves the buttons as they are.
+            If targetsListView.FocusedItem Is Nothing Then Exit Sub
             dropdownmatch = targetsListView.FocusedItem.SubItems(3).Text
             Dim targetchecking As String
             Dim targetlength As Integer
@@ -79,6 +81,8 @@ Partial Friend Class MySAN
                         ' With three parts, as in "a=b=c", itemcount is 3 and index 1 takes "b",
                         ' the part before the last '='.
                         totaltargets = itemcount
+                        ' A blank line, or one without '=', names no host.
+                        If itemcount < 2 Then Continue Do
                         targettext = likesplit(itemcount - 2)
                         Targetsforasingleline = SplitTbl(targettext, ":")
 
@@ -235,6 +239,7 @@ Partial Friend Class MySAN
         Else
             Dim targetcheck As String
             Dim targetlength As Integer
+            If targetsListView.FocusedItem Is Nothing Then Exit Sub
             targetcheck = targetsListView.FocusedItem.SubItems(3).Text
             targetlength = Len(targetcheck)
             If targetlength = 0 Then
@@ -297,6 +302,8 @@ Partial Friend Class MySAN
         Dim linecheck As String
 
         FileOpen(1, mysanRegistryValue & "\targets.conf", OpenMode.Input)
+        ' Cleared once before the scan; the last line that holds text decides.
+        targets_found = False
         Do While Not EOF(1)
             line = LineInput(1)
             linecheck = line
@@ -315,7 +322,6 @@ Partial Friend Class MySAN
                 Else
                     targets_found = False
                 End If
-                targets_found = False
             End If
         Loop
         FileClose(1)
@@ -449,6 +455,7 @@ Partial Friend Class MySAN
         Result = RegQueryValueEx(hKeyValue, SubKeyValue, 0, lType, 0, cbData)
 
         If Result Then
+            RegClose(hKeyValue)
             Err.Raise(vbObjectError + 6, , "Unable to read registry value '" & RegKey & "'")
         Else
 
@@ -469,11 +476,13 @@ Partial Friend Class MySAN
                 Result = RegQueryValueEx(hKeyValue, SubKeyValue, 0, 0, LongData, cbData)
             Else
 
+                RegClose(hKeyValue)
                 Err.Raise(vbObjectError + 7, , "Unsupported data type in registry value '" & RegKey & "'")
                 Exit Function
             End If
 
             If Result Then
+                RegClose(hKeyValue)
                 Err.Raise(vbObjectError + 6, , "Unable to read registry value '" & RegKey & "'")
             Else
 

@@ -197,8 +197,8 @@ L0:
 
 		hiSerial = HiWord(ldrvSerial)
 		loSerial = LoWord(ldrvSerial)
-		sHexDrvSerial = VB6.Format(Hex(hiSerial), "0000")
-		slnDrvSerial = VB6.Format(Hex(loSerial), "0000")
+		sHexDrvSerial = Microsoft.VisualBasic.Right("0000" & Hex(hiSerial), 4)
+		slnDrvSerial = Microsoft.VisualBasic.Right("0000" & Hex(loSerial), 4)
 		' The result is two 4-digit hex halves, for example "1234-ABCD".
 		DrvSerialNo = sHexDrvSerial & "-" & slnDrvSerial
 
@@ -453,6 +453,8 @@ L0:
 		If numberof_adapters = 0 Then
 			Exit Sub
 		End If
+		' With no row focused, as after a press below the rows, there is no drive to show.
+		If targetsListView.FocusedItem Is Nothing Then Exit Sub
 
 		hostDropDown.Text = "None"
 		Dim targetDriveNameString As String
@@ -502,6 +504,8 @@ L0:
 					i = 0
 					connection = LineInput(1)
 					firstset = SplitTbl(connection, "=")
+					' A blank line, or one without "=", names no host.
+					If itemcount < 2 Then Continue Do
 					' The indexes below use itemcount as the piece count of the SplitTbl call just
 					' before them. No other SplitTbl call may come between that call and the index
 					' that depends on it.

@@ -166,7 +166,7 @@ Friend Class Warning
 
         Try
             Dim rk As Microsoft.Win32.RegistryKey = RegBase.OpenSubKey(Key)
-            If Not rk Is Nothing Then RetVal = CStr(rk.GetValue(ValueName))
+            If Not rk Is Nothing Then RetVal = CStr(rk.GetValue(ValueName)) : rk.Close()
         Catch e As Exception
             ErrInfo = e.Message
         Finally
@@ -214,6 +214,7 @@ Friend Class Warning
             End If
 
             hWriteKey.SetValue(ValueName, CType(Value, Int32))
+            hWriteKey.Close()
 
             Return True
         Catch e As Exception
@@ -301,14 +302,12 @@ Friend Class Warning
                 thisItem = 0
         End Select
         If Action = "ADD" Then
-            ' This is addition, not a bitwise Or. If the letter's bit is already set, for example
-            ' 16 + 16, the result 32 sets the F bit instead of E.
-            thisItem = Int(rvalue) + Int((thisItem))
+            ' A bitwise Or sets the letter's bit and leaves a bit that is already set as it is.
+            thisItem = Int(rvalue) Or Int((thisItem))
 
         Else
-            ' Subtraction clears the bit only when it is already set. Otherwise it changes other
-            ' letters' bits or goes negative.
-            thisItem = Int(rvalue) - Int(thisItem)
+            ' And Not clears the letter's bit and leaves the other letters' bits as they are.
+            thisItem = Int(rvalue) And Not Int(thisItem)
 
         End If
         RetStatus = WriteToRegistry(Microsoft.Win32.RegistryHive.CurrentUser, "SOFTWARE\Microsoft\Windows\CurrentVersion\Policies\Explorer\", "NoDrives", thisItem)
@@ -325,8 +324,9 @@ Friend Class Warning
         processList = System.Diagnostics.Process.GetProcessesByName("Explorer")
         Dim processlist2() As Process
         processlist2 = System.Diagnostics.Process.GetProcesses()
+        ' The shell just started is spared, so that it stays running.
         For Each thisproc As Process In processlist2
-            If UCase(thisproc.ProcessName) = "EXPLORER" Then
+            If UCase(thisproc.ProcessName) = "EXPLORER" And thisproc.Id <> newitem.Id Then
                 thisproc.Kill()
             End If
         Next

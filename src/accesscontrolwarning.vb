@@ -76,6 +76,10 @@ Public Class accesscontrolwarning
                 MySAN.currentlyassignedhost.Text = MySAN.hostDropDown.Text
                 MySAN.Refresh()
             End If
+        ElseIf log = 0 Then
+            ' The access was taken away, so no host is assigned any more.
+            MySAN.selectedmysanhost.Text = selection
+            MySAN.currentlyassignedhost.Text = selection
         End If
         ' If rm_access returned 1, the drop-down goes back to the previous host.
         If log = 1 Then MySAN.hostDropDown.Text = previous

@@ -70,11 +70,19 @@ Public Class TargetsTests
         WriteLines("initiators.conf", "alpha=:", "beta=:")
         ClickDrive("E")
         Assert.Equal("None", Main().hostDropDown.Text)
+
+        ' A blank line in targets.conf: the list is built, and initiators.conf can be read after it.
+        Reset(targets:={"data=BLOCKDEV@D", ""}, initiators:={"alpha=:BLOCKDEV@D"})
+        ShowTab("Targets")
+        ClickDrive("D")
+        Assert.Equal("alpha", Main().hostDropDown.Text)
     End Sub
 
     <Fact>
     Public Sub Add_target_formats_the_drive_after_the_warning()
         Reset(targets:={"backup=BLOCKDEV@E"})
+        ' D is hidden already.
+        Registry.CurrentUser.OpenSubKey(ExplorerPolicies, True).SetValue("NoDrives", 8)
         Module1.ServiceStart("", ServiceName)
         File.WriteAllText(Path.Combine(Kernel32DriveFolder("D"), "old.txt"), "old data")
         ShowTab("Targets")
@@ -172,6 +180,12 @@ Public Class TargetsTests
         Assert.False(Forms.accesscontrolwarning.Visible)
         Assert.Equal({"alpha=:", "beta=:BLOCKDEV@E"}, File.ReadAllLines(ConfFile("initiators.conf")))
         Assert.True(Main().Enabled)
+
+        ClickDrive("E")
+        PickHost("None")
+        Forms.accesscontrolwarning.OKButton.PerformClick()
+        Assert.Equal({"alpha=:", "beta=:"}, File.ReadAllLines(ConfFile("initiators.conf")))
+        Assert.Equal("None", Main().currentlyassignedhost.Text)
     End Sub
 
     <Fact>
@@ -214,8 +228,13 @@ Public Class TargetsTests
         ShowTab("Targets")
         Main().refresh_general.PerformClick()
 
-        ' Mono raises MouseDown with no row focused yet.
         Dim row As Drawing.Rectangle = Main().targetsListView.Items(1).Bounds
+        ' A press below the rows, with none focused, leaves both buttons off.
+        For Each press As String In {"MouseDown", "MouseUp"}
+            Raise(Main().targetsListView, press, New MouseEventArgs(MouseButtons.Left, 1, row.X + 5, row.Bottom + 20, 0))
+        Next
+        Assert.False(Main().targetAddButton.Enabled Or Main().targetRemoveButton.Enabled)
+        ' Mono raises MouseDown with no row focused yet.
         Raise(Main().targetsListView, "MouseDown", New MouseEventArgs(MouseButtons.Left, 1, row.X + 5, row.Y + row.Height \ 2, 0))
 
         Assert.False(Main().targetAddButton.Enabled)
