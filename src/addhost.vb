@@ -38,6 +38,8 @@ Friend Class AddHost
         Me.Left = VB6.TwipsToPixelsX(Left)
         MySAN.Enabled = True
         MySAN.addHostButton.Enabled = True
+        MySAN.Okbutton.Enabled = True
+        MySAN.cal_tbl()
         MySAN.Show()
         eventArgs.Cancel = Cancel
     End Sub
