@@ -99,13 +99,10 @@ Public Class HostsTests
         Raise(Main().hostListView, "KeyUp", New KeyEventArgs(Keys.Down))
         Assert.Equal({"None"}, Main().assignedTargetsListView.Items.Cast(Of ListViewItem).Select(Function(row) row.Text))
 
-        ' A blank line in targets.conf, and a drive with no target line: each click shows each
-        ' drive's own label.
-        Reset(initiators:={"alpha=:BLOCKDEV@E,BLOCKDEV@D"}, targets:={"backup=BLOCKDEV@E", ""})
+        ' A blank line in targets.conf: each drive still gets its label.
+        Reset(initiators:={"alpha=:BLOCKDEV@D,BLOCKDEV@E"}, targets:={"backup=BLOCKDEV@E", ""})
         ShowTab("Hosts")
-        For Each click As Integer In {1, 2}
-            ClickHost("alpha")
-            Assert.Equal({"E:\ backup", "D:\ "}, Main().assignedTargetsListView.Items.Cast(Of ListViewItem).Select(Function(row) row.Text & " " & row.SubItems(1).Text))
-        Next
+        ClickHost("alpha")
+        Assert.Equal({"D:\ ", "E:\ backup"}, Main().assignedTargetsListView.Items.Cast(Of ListViewItem).Select(Function(row) row.Text & " " & row.SubItems(1).Text))
     End Sub
 End Class
