@@ -25,7 +25,7 @@ Friend Class ADDTARGET
 	''' and stops at the first other character. An empty string returns False because the loop never
 	''' runs.
 	''' </summary>
-	Private Function aplha1(ByRef txt As String) As Boolean
+	Private Function validName(ByRef txt As String) As Boolean
         Dim i As Short
         Dim ch1 As Char
         Dim intAsciiCode As Integer = 0
@@ -33,9 +33,9 @@ Friend Class ADDTARGET
             ch1 = CChar(Mid(txt, i, 1))
             intAsciiCode = Convert.ToInt32(ch1)
             If 97 <= intAsciiCode And intAsciiCode <= 122 Or 48 <= intAsciiCode And intAsciiCode < 58 Or intAsciiCode = 46 Or intAsciiCode = 45 Then 'or i=(.)
-                aplha1 = True
+                validName = True
             Else
-                aplha1 = False
+                validName = False
                 Exit For
             End If
         Next i
@@ -75,11 +75,11 @@ Friend Class ADDTARGET
 		Dim good As Boolean ' when passing text to function always pass text variable as string (or thing you want to change in the function)
 		
         '''''''''''
-        'function to test aplhanumeric changes(lowercase letters,numbers & symbols like . -)
-        good = aplha1(targetNameText.Text)
+        'function to test alphanumeric changes(lowercase letters,numbers & symbols like . -)
+        good = validName(targetNameText.Text)
 		len_text = Len(targetNameText.Text)
 		
-        ' A name must be 1 to 16 characters and pass aplha1, otherwise the box is cleared and
+        ' A name must be 1 to 16 characters and pass validName, otherwise the box is cleared and
         ' nothing else runs.
         If len_text > 16 Or len_text < 1 Or Not good Then
             MsgBox("The name entered contains invalid characters or is too long.", MsgBoxStyle.OkOnly, "Invalid Name")

@@ -532,7 +532,7 @@ error_handler:
 
         ' Keyboard moves through the host list are handled the same way as a mouse click.
         If ((KeyCode = System.Windows.Forms.Keys.Up) Or (KeyCode = System.Windows.Forms.Keys.Down) Or (KeyCode = System.Windows.Forms.Keys.End) Or (KeyCode = System.Windows.Forms.Keys.Home)) Or (KeyCode = System.Windows.Forms.Keys.PageDown) Or (KeyCode = System.Windows.Forms.Keys.PageUp) Then
-            hostListView_Click1(hostListView, New System.EventArgs())
+            hostListView_Click(hostListView, New System.EventArgs())
         End If
     End Sub
 

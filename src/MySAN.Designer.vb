@@ -88,7 +88,7 @@ Partial Friend Class MySAN
     Private mysan_loop As Integer
     Private array_count As Integer
     Private hostviewchange As Boolean
-    Private seletedinitiator As String
+    Private selectedInitiator As String
     Private listitemSelect As System.Windows.Forms.ListViewItem
     Private mysanRegistryValue As String
     Private selectedHostName As String

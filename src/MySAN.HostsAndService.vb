@@ -3,7 +3,7 @@ Option Explicit On
 Imports System.IO
 Partial Friend Class MySAN
 	Inherits System.Windows.Forms.Form
-    Public Sub hostListView_Click1(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles hostListView.Click
+    Public Sub hostListView_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles hostListView.Click
         Dim clickedHost As String
         Dim spaceline As String
         Dim textLine As Object
@@ -36,7 +36,7 @@ Partial Friend Class MySAN
         Dim itemIndex As Object
         Dim val1 As Object
         Dim dynamicItemCount As Long
-        Dim targestCount As Object
+        Dim lastField As Object
 
         ' The list is cleared before the early exit, so an empty host list leaves the panel empty
         ' instead of showing the previous host's drives.
@@ -65,12 +65,12 @@ Partial Friend Class MySAN
                 'split the text line based on the comma
                 linesplit = SplitTbl(initiatorList, ",")
                 'Find the line in the file where the name has to be found
-                targestCount = itemCount - 1
+                lastField = itemCount - 1
                 initiatorCount = 0
                 loopcheck = True
                 ' The scan stops at the first field that matches the clicked host (loopcheck
                 ' cleared) or after the last comma field.
-                While initiatorCount <= targestCount And loopcheck = True
+                While initiatorCount <= lastField And loopcheck = True
                     If equal_check((linesplit(initiatorCount))) = True Then
                         initiatorSplit = SplitTbl(linesplit(initiatorCount), "=")
                         itemcount3 = itemCount - 1
@@ -97,7 +97,7 @@ Partial Friend Class MySAN
                                 ' example, "h=vE,BLOCKDEV@F,BLOCKDEV@G" gives "E+F+G". The match
                                 ' is case-sensitive, and the run stops at the first field that
                                 ' lacks "@" or does not start with BLOCKDEV.
-                                While ((initiatorCount + 1) <= targestCount And DeviceLoopCount = 0)
+                                While ((initiatorCount + 1) <= lastField And DeviceLoopCount = 0)
                                     itemcheck = blockdiv_check(linesplit(initiatorCount + 1))
                                     If itemcheck = True Then
                                         targetsVolume = SplitTbl(linesplit(initiatorCount + 1), "@")
@@ -143,7 +143,7 @@ Partial Friend Class MySAN
                                 If textCompare = 0 Then
                                     spaceline = Trim(Strings.Right(initiatorSplit(itemcount3), 1))
                                     DeviceLoopCount = 0
-                                    While ((initiatorCount + 1) <= targestCount And DeviceLoopCount = 0)
+                                    While ((initiatorCount + 1) <= lastField And DeviceLoopCount = 0)
                                         itemcheck = blockdiv_check(linesplit(initiatorCount + 1))
                                         If itemcheck = True Then
                                             targetsVolume = SplitTbl(linesplit(initiatorCount + 1), "@")
@@ -291,20 +291,20 @@ ErrorHandler:
     Private Sub hostListView_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles hostListView.KeyDown
         Select Case e.KeyValue
             Case System.Windows.Forms.Keys.Up
-                hostListView_Click1(hostListView, New System.EventArgs())
+                hostListView_Click(hostListView, New System.EventArgs())
             Case System.Windows.Forms.Keys.Down
-                hostListView_Click1(hostListView, New System.EventArgs())
+                hostListView_Click(hostListView, New System.EventArgs())
             Case System.Windows.Forms.Keys.End
-                hostListView_Click1(hostListView, New System.EventArgs())
+                hostListView_Click(hostListView, New System.EventArgs())
             Case System.Windows.Forms.Keys.Home
-                hostListView_Click1(hostListView, New System.EventArgs())
+                hostListView_Click(hostListView, New System.EventArgs())
         End Select
     End Sub
 
     Private Sub hostListView_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles hostListView.KeyPress
         Dim KeyAscii As Short = Asc(eventArgs.KeyChar)
         ' Enter refreshes the drive panel the same way a click does.
-        If KeyAscii = 13 Then hostListView_Click1(hostListView, New System.EventArgs())
+        If KeyAscii = 13 Then hostListView_Click(hostListView, New System.EventArgs())
         eventArgs.KeyChar = Chr(KeyAscii)
         If KeyAscii = 0 Then eventArgs.Handled = True
     End Sub
@@ -445,16 +445,16 @@ Errorhandler2:
     ''' Returns True only when every character is a digit or ".". Empty text returns False, because
     ''' the result is only set inside the loop.
     ''' </summary>
-    Private Function aplha1(ByRef txt As String) As Boolean
+    Private Function digitsAndDots(ByRef txt As String) As Boolean
         'To check only alphanumeric characters with dot(".") only
         Dim value As Object
         Dim a As Short
         For a = 1 To Len(txt)
             value = Mid(txt, a, 1)
             If (value >= "0" And value <= "9") Or value = "." Then
-                aplha1 = True
+                digitsAndDots = True
             Else
-                aplha1 = False
+                digitsAndDots = False
                 Exit For
             End If
         Next a

@@ -258,7 +258,7 @@ reports_error:
         If mysanTabStrip.SelectedItem._ObjectDefault = "General" Then
 
             Dim isDiskArray As Boolean
-            Dim isConfigaded As Boolean
+            Dim isConfigured As Boolean
 
             AdapterListView.Items.Clear()
             offradio.Visible = True
@@ -318,7 +318,7 @@ reports_error:
             '********Read configuration files "initiators.conf"******
             '********Read configuration files "targets.conf"*********
             '********************************************************
-            isConfigaded = System.IO.File.Exists((mysanRegistryValue & "\initiators.conf"))
+            isConfigured = System.IO.File.Exists((mysanRegistryValue & "\initiators.conf"))
 
             isDiskArray = System.IO.File.Exists((mysanRegistryValue & "\targets.conf"))
 
@@ -345,7 +345,7 @@ reports_error:
             ' On can be chosen only when both config files exist, at least one adapter is checked
             ' and targets.conf has a line for which blockdiv_check returns True. Otherwise Off is
             ' forced and the service is not queried.
-            If isConfigaded = True And isDiskArray = True And isAdapterChecked = True And isData = True Then
+            If isConfigured = True And isDiskArray = True And isAdapterChecked = True And isData = True Then
                 onRadio.Enabled = True
             Else
                 onRadio.Enabled = False

@@ -31,7 +31,7 @@ Partial Friend Class MySAN
 	End Sub
 
 	Function selecthost() As String
-		selecthost = seletedinitiator
+		selecthost = selectedInitiator
 	End Function
 
 
@@ -556,8 +556,8 @@ L0:
 								If block_div_result = True Then
 									Select Case StrComp(getnimbusdrive, Trim(Microsoft.VisualBasic.Right(firstset(itemcount2), 1)), compare_method)
 										Case 0
-											Dim Sesstion_value() As String
-											Sesstion_value = SplitTbl(firstset(itemcount2 - 1), ":")
+											Dim Session_value() As String
+											Session_value = SplitTbl(firstset(itemcount2 - 1), ":")
 											itemcount3 = itemcount - 1
 											If nameOK(iqn_hostname) = False Then
 												Dim P As Integer
@@ -565,7 +565,7 @@ L0:
 												hostDropDown.Text = Trim(Microsoft.VisualBasic.Right(iqn_hostname, P - 1))
 												hostDropDown.Text = iqn_hostname
 											Else
-												hostDropDown.Text = Sesstion_value(itemcount3)
+												hostDropDown.Text = Session_value(itemcount3)
 
 												hostDropDown.Text = iqn_hostname
 											End If

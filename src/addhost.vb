@@ -47,12 +47,12 @@ Friend Class AddHost
     ''' Returns True only when every character is allowed. An empty string returns False because the
     ''' loop never runs, so "host-1.a" passes and "Host" fails on the capital H.
     ''' </summary>
-    Private Function aplha1(ByRef txt As String) As Boolean
+    Private Function validName(ByRef txt As String) As Boolean
         Dim s As Char
-        Dim Alpha1 As Boolean
+        Dim valid As Boolean
         Dim i As Short
         Dim Ais As Integer
-        Alpha1 = 0
+        valid = 0
         Ais = 0
         Dim txtLen As Short
         txtLen = Len(txt)
@@ -62,13 +62,13 @@ Friend Class AddHost
             ' Character codes 97 to 122 are lowercase a to z, 48 to 57 are digits, 46 is a dot and
             ' 45 is a hyphen.
             If (((Ais >= 97 And Ais <= 122) Or (Ais >= 48 And Ais < 58)) Or (Ais = 46 Or Ais = 45)) Then
-                Alpha1 = True
+                valid = True
             Else
-                Alpha1 = False
+                valid = False
                 Exit For
             End If
         Next i
-        aplha1 = Alpha1
+        validName = valid
 
     End Function
 
@@ -102,7 +102,7 @@ Friend Class AddHost
         Dim name_len As Integer
         Dim Alphanumeric As Boolean, ec As Object
 
-        Alphanumeric = aplha1(hostNameText.Text)
+        Alphanumeric = validName(hostNameText.Text)
         name_len = Len(hostNameText.Text)
         ' Accepts 1 to 16 allowed characters. Uppercase already fails the character test, so the
         ' "NONE" test catches "none".
