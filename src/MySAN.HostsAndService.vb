@@ -5,34 +5,31 @@ Partial Friend Class MySAN
 	Inherits System.Windows.Forms.Form
     Public Sub hostListView_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles hostListView.Click
         Dim clickedHost As String
-        Dim spaceline As String
-        Dim textLine As Object
+        Dim driveLetters As String
+        Dim lastPart As Object
         Dim itemcheck As Boolean
         Dim linesplit() As String
         Dim initiatorList As String
         Dim initiatorCount As Long
-        Dim initiatorName As Object
+        Dim nameLength As Object
         Dim holdName As Object
         Dim initiatorSplit() As String
         Dim targetsVolume() As String
         Dim loopcheck As Boolean
-        Dim hostLen As Long
-        Dim hostLine As Object
         Dim deviceCount As Object
         Dim textComp As Object
         Dim textCompare As Object
-        Dim targetname As String
+        Dim targetLine As String
         Dim targetLabel As String
         Dim DeviceLoopCount As Object
         Dim chrVolumename As String
         Dim FreeBytes As Decimal
-        Dim Used As Decimal
-        Dim totalSizeGB As Decimal
-        Dim FreeSpace As Object
-        Dim usedSpace As Object
+        Dim TotalFreeBytes As Decimal
+        Dim TotalBytes As Decimal
+        Dim driveSize As Object
         Dim usedPercent As Object
-        Dim volumeBuffer As String
-        Dim SerialNumberBuffer As String
+        Dim serialNumber As String
+        Dim volumeLabel As String
         Dim itemIndex As Object
         Dim val1 As Object
         Dim dynamicItemCount As Long
@@ -51,13 +48,11 @@ Partial Friend Class MySAN
 
         'Find the  highlighted text
         clickedHost = hostListView.FocusedItem.Text
-        hostLen = Len(clickedHost)
         'Find the line in the file where the name has to be found
         FileOpen(2, mysanRegistryValue & "\initiators.conf", OpenMode.Input)
         While Not EOF(2)
             i = 0
-            hostLine = LineInput(2)
-            initiatorList = hostLine
+            initiatorList = LineInput(2)
             ' Only lines containing "@" are parsed. Every other line in initiators.conf is
             ' skipped.
             itemcheck = blockdiv_check((initiatorList))
@@ -82,8 +77,8 @@ Partial Friend Class MySAN
                             ' These comparisons ignore case.
                             itemcheck = nameOK((initiatorSplit(0)))
                             If itemcheck = False Then
-                                initiatorName = Len(initiatorSplit(0))
-                                holdName = Trim(Strings.Right(initiatorSplit(0), initiatorName - 1))
+                                nameLength = Len(initiatorSplit(0))
+                                holdName = Trim(Strings.Right(initiatorSplit(0), nameLength - 1))
                                 textComp = StrComp(holdName, clickedHost, CompareMethod.Text)
                             Else
                                 textComp = StrComp(initiatorSplit(0), clickedHost, CompareMethod.Text)
@@ -91,7 +86,7 @@ Partial Friend Class MySAN
                             If textComp = 0 Then
                                 ' The row starts with the last character after "=", which is later
                                 ' used as a drive letter.
-                                spaceline = Trim(Strings.Right(initiatorSplit(1), 1))
+                                driveLetters = Trim(Strings.Right(initiatorSplit(1), 1))
                                 DeviceLoopCount = 0
                                 ' The BLOCKDEV@x fields that follow are appended as "+x". For
                                 ' example, "h=vE,BLOCKDEV@F,BLOCKDEV@G" gives "E+F+G". The match
@@ -103,7 +98,7 @@ Partial Friend Class MySAN
                                         targetsVolume = SplitTbl(linesplit(initiatorCount + 1), "@")
                                         deviceCount = StrComp(targetsVolume(0), "BLOCKDEV", CompareMethod.Binary)
                                         If deviceCount = 0 Then
-                                            spaceline = spaceline & "+" & targetsVolume(1)
+                                            driveLetters = driveLetters & "+" & targetsVolume(1)
                                             ' Advancing the outer index here stops the outer loop
                                             ' from treating the appended fields as host fields.
                                             initiatorCount = initiatorCount + 1
@@ -120,8 +115,8 @@ Partial Friend Class MySAN
                         Else
                             itemcheck = nameOK((initiatorSplit(0)))
                             If itemcheck = False Then
-                                initiatorName = Len(initiatorSplit(0))
-                                holdName = Trim(Strings.Right(initiatorSplit(0), initiatorName - 1))
+                                nameLength = Len(initiatorSplit(0))
+                                holdName = Trim(Strings.Right(initiatorSplit(0), nameLength - 1))
                                 textComp = StrComp(holdName, clickedHost, CompareMethod.Text)
                             Else
                                 textComp = StrComp(initiatorSplit(0), clickedHost, CompareMethod.Text)
@@ -129,19 +124,19 @@ Partial Friend Class MySAN
                             If textComp = 0 Then
                                 ' A host matched by name alone has no drive, so "None" is shown
                                 ' for it.
-                                spaceline = "None"
+                                driveLetters = "None"
                                 loopcheck = 0
                             Else
                                 ' Otherwise the host is looked for as the last ":"-separated part
                                 ' of the next-to-last "=" part, with its first character dropped.
                                 ' This compare is case-sensitive, unlike the one above.
                                 targetsVolume = SplitTbl(initiatorSplit(itemcount3 - 1), ":")
-                                textLine = itemCount - 1
-                                initiatorName = Len(targetsVolume(textLine))
-                                holdName = Trim(Strings.Right(targetsVolume(textLine), initiatorName - 1))
+                                lastPart = itemCount - 1
+                                nameLength = Len(targetsVolume(lastPart))
+                                holdName = Trim(Strings.Right(targetsVolume(lastPart), nameLength - 1))
                                 textCompare = StrComp(holdName, clickedHost, CompareMethod.Binary)
                                 If textCompare = 0 Then
-                                    spaceline = Trim(Strings.Right(initiatorSplit(itemcount3), 1))
+                                    driveLetters = Trim(Strings.Right(initiatorSplit(itemcount3), 1))
                                     DeviceLoopCount = 0
                                     While ((initiatorCount + 1) <= lastField And DeviceLoopCount = 0)
                                         itemcheck = blockdiv_check(linesplit(initiatorCount + 1))
@@ -149,7 +144,7 @@ Partial Friend Class MySAN
                                             targetsVolume = SplitTbl(linesplit(initiatorCount + 1), "@")
                                             deviceCount = StrComp(targetsVolume(0), "BLOCKDEV", CompareMethod.Binary)
                                             If deviceCount = 0 Then
-                                                spaceline = spaceline & "+" & targetsVolume(1)
+                                                driveLetters = driveLetters & "+" & targetsVolume(1)
                                                 initiatorCount = initiatorCount + 1
                                             Else
                                                 DeviceLoopCount = 1
@@ -166,11 +161,11 @@ Partial Friend Class MySAN
                                     For val1 = 1 To itemcount3 - 2 'dynamic targets
                                         targetsVolume = SplitTbl(initiatorSplit(val1), ":")
                                         dynamicItemCount = itemCount - 1
-                                        initiatorName = Len(targetsVolume(dynamicItemCount))
-                                        holdName = Trim(Strings.Right(targetsVolume(dynamicItemCount), initiatorName - 1))
+                                        nameLength = Len(targetsVolume(dynamicItemCount))
+                                        holdName = Trim(Strings.Right(targetsVolume(dynamicItemCount), nameLength - 1))
                                         textCompare = StrComp(holdName, clickedHost, CompareMethod.Binary)
                                         If textCompare = 0 Then
-                                            spaceline = "None"
+                                            driveLetters = "None"
                                             loopcheck = False
                                             Exit For
                                         End If
@@ -192,7 +187,7 @@ Partial Friend Class MySAN
 
         Dim initiatorTable() As String
         ' One entry per drive letter. itemIndex is the last index of this split.
-        initiatorTable = SplitTbl(spaceline, "+")
+        initiatorTable = SplitTbl(driveLetters, "+")
         itemIndex = itemCount - 1
         For i = 0 To itemIndex
 
@@ -206,12 +201,9 @@ Partial Friend Class MySAN
             Dim diskset As Object
             FileOpen(1, mysanRegistryValue & "\targets.conf", OpenMode.Input)
             While Not EOF(1)
-                'Read enteire line
-                textLine = LineInput(1)
-                'Save the entire value in string variable
-                targetname = textLine
-                'Split the targetname based on "@" symbol
-                linesplit = SplitTbl(targetname, "@")
+                targetLine = LineInput(1)
+                'Split the line based on "@" symbol
+                linesplit = SplitTbl(targetLine, "@")
                 itemcount2 = itemCount - 1
                 ' A line matches when the first character after "@" equals the drive letter,
                 ' ignoring case. If several lines match, the last one supplies the label.
@@ -230,23 +222,21 @@ ErrorHandler:
             ' 53 (file not found) or a line without "@", closes the file here.
             If Err.Number > 0 Then FileClose(1)
             chrVolumename = initiatorTable(i) & ":\"
-            GetDiskFreeSpaceEx(chrVolumename, FreeBytes, totalSizeGB, Used)
+            GetDiskFreeSpaceEx(chrVolumename, FreeBytes, TotalBytes, TotalFreeBytes)
             ' The size column is derived from the second value returned above, not from FreeBytes.
-            FreeSpace = Math.Round(totalSizeGB / 107374182.4, 2)
-            Call rgbGetVolume(chrVolumename, SerialNumberBuffer, volumeBuffer)
-            usedSpace = SerialNumberBuffer
+            driveSize = Math.Round(TotalBytes / 107374182.4, 2)
+            Call rgbGetVolume(chrVolumename, volumeLabel, serialNumber)
             ' A drive that reports zero size, or that the call could not read, is listed as
             ' "None". Inserting at i keeps rows aligned with initiatorTable either way.
-            If FreeSpace > 0 Then
+            If driveSize > 0 Then
 
                 ' The percentage is scaled by 1000 here and scaled back at the rounding step
                 ' further down.
-                usedPercent = (totalSizeGB * 1000 - Used * 1000) / 107374182.4
-                ' This must run before FreeSpace is divided by 10 below. Moving it after that step
+                usedPercent = (TotalBytes * 1000 - TotalFreeBytes * 1000) / 107374182.4
+                ' This must run before driveSize is divided by 10 below. Moving it after that step
                 ' would change the percentage tenfold.
-                usedPercent = Math.Round((usedPercent * 100) / (FreeSpace))
+                usedPercent = Math.Round((usedPercent * 100) / (driveSize))
                 chrVolumename = UCase(initiatorTable(i)) & ":\"
-                itemIndex = assignedTargetsListView.Items.Count 'Finds the count of the items in the list view
                 assignedTargetsListView.Items.Insert(i, chrVolumename) 'inserts the item in the listview control
                 ' A freshly inserted item has only its first column. The Text branches only apply
                 ' when subitems already exist.
@@ -256,13 +246,13 @@ ErrorHandler:
                     assignedTargetsListView.Items(i).SubItems.Insert(1, New ListViewItem.ListViewSubItem(Nothing, targetLabel))
 
                 End If
-                FreeSpace = Math.Round(FreeSpace / 10, 2)
+                driveSize = Math.Round(driveSize / 10, 2)
                 If assignedTargetsListView.Items(i).SubItems.Count > 2 Then
                     ' Insert the text in the third column of the corresponding row
-                    assignedTargetsListView.Items(i).SubItems(2).Text = FreeSpace & " GB"
+                    assignedTargetsListView.Items(i).SubItems(2).Text = driveSize & " GB"
                 Else
                     ' Insert the new item in the third column of the corresponding row
-                    assignedTargetsListView.Items(i).SubItems.Insert(2, New ListViewItem.ListViewSubItem(Nothing, FreeSpace & " GB"))
+                    assignedTargetsListView.Items(i).SubItems.Insert(2, New ListViewItem.ListViewSubItem(Nothing, driveSize & " GB"))
 
                 End If
 
@@ -317,7 +307,6 @@ ErrorHandler:
         Dim filecheck As Boolean
         Dim targetcheck As Boolean
         Dim returnCount As Boolean
-        Dim textLine As Object
         Dim textCompare As String
         Dim themeSetting As Object
         onImage.Visible = False
@@ -393,8 +382,7 @@ ErrorHandler:
             FileOpen(1, (mysanRegistryValue & "\targets.conf"), OpenMode.Input)
 
             While Not EOF(1)
-                textLine = LineInput(1)
-                textCompare = textLine
+                textCompare = LineInput(1)
                 returnCount = blockdiv_check(textCompare)
                 If returnCount = True Then targetcheck = True
             End While
@@ -555,7 +543,6 @@ Errorhandler2:
         Dim targetSplit() As String
         Dim itemcheck As Object
         Dim keyDeny As Object
-        Dim TargetLine As Object
         Dim service As String
 
         ' The flag suppresses exactly one call and is cleared here.
@@ -586,8 +573,7 @@ Errorhandler2:
             End If
 
             While Not EOF(1)
-                TargetLine = LineInput(1)
-                intermvalue = TargetLine
+                intermvalue = LineInput(1)
                 ' Any blank line refuses the start, wherever it appears in the file.
                 textcheck = Len(intermvalue)
                 'check to see if the string in the file has minimum character count
