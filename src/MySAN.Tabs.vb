@@ -223,7 +223,7 @@ reports_error:
 		On Error GoTo reports_error
 		
 		Dim TotalBytes As Long
-		Dim UntilFreeBytes As Long
+		Dim TotalFreeBytes As Long
 		Dim FreeBytes As Long
 		Dim DriveInfo As String
 		Dim StringItems As String
@@ -233,22 +233,20 @@ reports_error:
 		Dim CurrentDrive As String
 		Dim boot_drive As String
 		Dim RegistryDrivestr As String
-        Dim VolumeNameBuffer As String
-        Dim Totctr4 As Object
+        Dim serialNumber As String
+        Dim driveSize As Object
         Dim rtnValue As Integer
-        Dim mysanRegistryValueInfo As String
-        Dim mysanRegistryValueMainCount As String
+        Dim volumeLabel As String
+        Dim mysan_drive As String
         Dim table() As String
-        Dim hstr As String
+        Dim driveTarget As String
         Dim substr() As String
-        Dim linecount As Object
-        Dim boot_drive_code As String
+        Dim drive_letter As String
         Dim mysan_drive_code As Short
         Dim regbootdrive_code As Integer
         Dim sysdrive_code As Short
-        Dim drivestr As Short
-        Dim drivetstr As Integer
-        Dim passstr As String
+        Dim driveCount As Short
+        Dim fileSystemName As String
         Dim res As Object
         Dim isAdapterChecked As Boolean
         Dim adapterIndex As Integer
@@ -329,12 +327,10 @@ reports_error:
                 ' File number 1 is also used by the Targets branch. It is closed after reading,
                 ' since opening a number that is already open raises an error.
                 FileOpen(1, mysanRegistryValue & "\targets.conf", OpenMode.Input, OpenAccess.Default, OpenShare.Default, -1)
-                Dim Item As Object
                 Do While (Not FileSystem.EOF(1))
-                    Item = LineInput(1)
                     'Here is where the actual processing of each line
                     'should be done in a do while loop
-                    strLine2 = CStr(Item) 'Store Line
+                    strLine2 = LineInput(1) 'Store Line
                     If blockdiv_check(strLine2) = True Then
                         isData = True
                     End If
@@ -442,7 +438,7 @@ reports_error:
 
             ' Example: a CommonFilesDir of "D:\Program Files\Common Files" gives "D".
             boot_drive = Trim(Microsoft.VisualBasic.Left(RegistryDrivestr, 1))
-            mysanRegistryValueMainCount = Trim(Microsoft.VisualBasic.Left(mysanRegistryValue, 1))
+            mysan_drive = Trim(Microsoft.VisualBasic.Left(mysanRegistryValue, 1))
 
             connectionSettingFrame.Item(0).Visible = False
             mysanStatusframe.Item(1).Visible = False
@@ -454,13 +450,13 @@ reports_error:
             hostDropDown.Enabled = False
 
             Dim breakcnt As Short
-            Dim rt_max As Boolean
+            Dim targetsReadable As Boolean
             breakcnt = 0
-            rt_max = True
+            targetsReadable = True
             On Error GoTo reports_error
             res = 0
             itemcount2 = 0
-            drivestr = 0
+            driveCount = 0
             StringItems = GetDriveString() 'from the api call
             breakcnt = 0
             tempStr = vbNullChar
@@ -473,13 +469,13 @@ reports_error:
                 ' Win32 drive types 0 to 2 (unknown, no root, removable) are left out. CD-ROM
                 ' drives are judged by the value GetMediaType returned, and its 0 on failure also
                 ' leaves them out.
-                If DriveType > 2 Then
-                    drivestr = drivestr + 1
+                If DriveType > DRIVE_REMOVABLE Then
+                    driveCount = driveCount + 1
                     CurrentDrive = DriveInfo
-                    boot_drive_code = Trim(Microsoft.VisualBasic.Left(CurrentDrive, 1))
-                    regbootdrive_code = StrComp(UCase(boot_drive_code), UCase(boot_drive), CompareMethod.Text)
-                    mysan_drive_code = StrComp(UCase(boot_drive_code), UCase(mysanRegistryValueMainCount), CompareMethod.Text)
-                    sysdrive_code = StrComp(UCase(boot_drive_code), "C", CompareMethod.Text)
+                    drive_letter = Trim(Microsoft.VisualBasic.Left(CurrentDrive, 1))
+                    regbootdrive_code = StrComp(UCase(drive_letter), UCase(boot_drive), CompareMethod.Text)
+                    mysan_drive_code = StrComp(UCase(drive_letter), UCase(mysan_drive), CompareMethod.Text)
+                    sysdrive_code = StrComp(UCase(drive_letter), "C", CompareMethod.Text)
 
                     ' Leaves out drive C, the drive holding Common Files and the drive holding the
                     ' MySAN install path. Example: with Common Files on D and the install on F,
@@ -491,73 +487,71 @@ reports_error:
                         ' including errors for later drives. reports_error is no longer the
                         ' handler.
                         On Error GoTo targets_read_error
-                        ' rt_max goes False on the first failed read, so targets.conf is not
-                        ' reopened for the remaining drives and their host column stays empty.
-                        If rt_max = True Then
+                        ' targetsReadable goes False on the first failed read, so targets.conf is
+                        ' not reopened for the remaining drives and their target column stays empty.
+                        If targetsReadable = True Then
                             FileOpen(1, mysanRegistryValue & "\targets.conf", OpenMode.Input, OpenAccess.Default, OpenShare.Default, -1) 'From path variable to track the boot drive name from the file
 
                             Dim Item1 As String
 
                             While (Not FileSystem.EOF(1))
-                                linecount = FileSystem.LineInput(1) 'Store Line
+                                Item1 = FileSystem.LineInput(1) 'Store Line
                                 'Here is where the actual processing of each line
                                 'should be done in a do while loop
-                                Item1 = CStr(linecount)
-                                ' A line such as "host1=abc@E:\" splits into "host1=abc" and
-                                ' "E:\". The letter E is compared with the drive, and on a match
-                                ' the text before "=" (host1) becomes the host. A later matching
+                                ' A line such as "backup=BLOCKDEV@E" splits into "backup=BLOCKDEV"
+                                ' and "E". The letter E is compared with the drive, and on a match
+                                ' the text before "=" (backup) becomes the target. A later matching
                                 ' line overwrites an earlier one. A line with nothing after "@",
                                 ' including an empty line, makes substr(1) raise an error and
                                 ' jumps to targets_read_error, which closes the file.
                                 substr = SplitTbl(Item1, "@") 'Take the line perform split API on the string
                                 itemcount2 = itemcount - 1 'Get count of items take 1 from the number of items
-                                regbootdrive_code = StrComp(boot_drive_code, Trim(Microsoft.VisualBasic.Left(substr(1), 1)), Microsoft.VisualBasic.CompareMethod.Text)
+                                regbootdrive_code = StrComp(drive_letter, Trim(Microsoft.VisualBasic.Left(substr(1), 1)), Microsoft.VisualBasic.CompareMethod.Text)
 
                                 If regbootdrive_code = 0 Then 'if found
                                     table = SplitTbl(substr(0), "=")
-                                    hstr = table(0) 'Storing the value of the file
+                                    driveTarget = table(0) 'Storing the value of the file
                                 End If
                             End While 'Fetch another line if the first line is not matched
                             FileClose(1)
                         End If
 targets_read_error:
                         If Err.Number > 0 Then
-                            rt_max = False
+                            targetsReadable = False
                             FileClose(1)
                         End If
 
-                        Totctr4 = 0
-                        Result = GetDiskFreeSpaceEx(CurrentDrive, FreeBytes, TotalBytes, UntilFreeBytes)
-                        mysanRegistryValueInfo = Space(33)
-                        passstr = Space(32)
-                        rtnValue = GetVolumeInformation(CurrentDrive, mysanRegistryValueInfo, Len(mysanRegistryValueInfo), 0, 0, 0, passstr, Len(passstr))
+                        driveSize = 0
+                        Result = GetDiskFreeSpaceEx(CurrentDrive, FreeBytes, TotalBytes, TotalFreeBytes)
+                        volumeLabel = Space(33)
+                        fileSystemName = Space(32)
+                        rtnValue = GetVolumeInformation(CurrentDrive, volumeLabel, Len(volumeLabel), 0, 0, 0, fileSystemName, Len(fileSystemName))
 
                         ' Only a return of exactly 1 gives a size. A return of 0 shows
-                        ' "Unformatted", and any other value leaves Totctr4 at 0, shown as "0 GB".
+                        ' "Unformatted", and any other value leaves driveSize at 0, shown as "0 GB".
                         If rtnValue = 1 Then
-                            Totctr4 = Math.Round(TotalBytes / 1073741824.0, 2)
+                            driveSize = Math.Round(TotalBytes / 1073741824.0, 2)
                         ElseIf rtnValue = 0 Then
-                            Totctr4 = "Unformatted"
+                            driveSize = "Unformatted"
                         End If
 
-                        mysanRegistryValueInfo = " "
-                        VolumeNameBuffer = " "
+                        volumeLabel = " "
+                        serialNumber = " "
 
-                        Call rgbGetVolume(CurrentDrive, mysanRegistryValueInfo, VolumeNameBuffer)
+                        Call rgbGetVolume(CurrentDrive, volumeLabel, serialNumber)
 
                         Dim DispLabel As Object
-                        DispLabel = mysanRegistryValueInfo
+                        DispLabel = volumeLabel
 
                         ' rtnValue is the GetVolumeInformation result. The label is replaced only
                         ' when that call failed; otherwise the text rgbGetVolume put into
-                        ' mysanRegistryValueInfo is shown.
+                        ' volumeLabel is shown.
                         If rtnValue = 0 Then
-                            mysanRegistryValueInfo = "(no label)"
+                            volumeLabel = "(no label)"
                         End If
 
                         targetsListView.Enabled = True
                         targetsListView.Items.Insert((breakcnt), CurrentDrive)
-                        drivetstr = targetsListView.Items(breakcnt).SubItems.Count
                         ' A new ListViewItem already holds its text as subitem 0, so Count is 1
                         ' before this Add and 2 after it. The label therefore always goes into
                         ' SubItems(1), and size and host are inserted at 2 and 3. The columns end
@@ -565,13 +559,13 @@ targets_read_error:
                         targetsListView.Items(breakcnt).SubItems.Add("")
                         'Set the disk drive label value
                         If targetsListView.Items(breakcnt).SubItems.Count > 0 Then
-                            targetsListView.Items(breakcnt).SubItems(1).Text = mysanRegistryValueInfo
+                            targetsListView.Items(breakcnt).SubItems(1).Text = volumeLabel
                         Else
                             targetsListView.Items(breakcnt).SubItems.Insert(1, New ListViewItem.ListViewSubItem(Nothing, DispLabel))
                         End If
 
                         'Set the disk drive total capacity value
-                        If Totctr4.ToString = "Unformatted" Then
+                        If driveSize.ToString = "Unformatted" Then
                             If targetsListView.Items(breakcnt).SubItems.Count > 2 Then
                                 targetsListView.Items(breakcnt).SubItems(2).Text = "Unformatted"
                             Else
@@ -579,18 +573,18 @@ targets_read_error:
                             End If
                         Else
                             If targetsListView.Items(breakcnt).SubItems.Count > 2 Then
-                                targetsListView.Items(breakcnt).SubItems(2).Text = Totctr4 & " GB"
+                                targetsListView.Items(breakcnt).SubItems(2).Text = driveSize & " GB"
                             Else
-                                targetsListView.Items(breakcnt).SubItems.Insert(2, New ListViewItem.ListViewSubItem(Nothing, Totctr4 & " GB"))
+                                targetsListView.Items(breakcnt).SubItems.Insert(2, New ListViewItem.ListViewSubItem(Nothing, driveSize & " GB"))
                             End If
                         End If
 
 
-                        'Set the disk drive iqn value
+                        'Set the disk drive target value
                         If targetsListView.Items(breakcnt).SubItems.Count > 3 Then
-                            targetsListView.Items(breakcnt).SubItems(3).Text = hstr
+                            targetsListView.Items(breakcnt).SubItems(3).Text = driveTarget
                         Else
-                            targetsListView.Items(breakcnt).SubItems.Insert(3, New ListViewItem.ListViewSubItem(Nothing, hstr))
+                            targetsListView.Items(breakcnt).SubItems.Insert(3, New ListViewItem.ListViewSubItem(Nothing, driveTarget))
                         End If
 
                         ' breakcnt counts only the drives that were listed, so rows stay
@@ -599,11 +593,11 @@ targets_read_error:
 
 
                         ' Cleared so a drive with no matching line in targets.conf shows an empty
-                        ' host rather than the previous drive's host.
-                        hstr = ""
+                        ' target rather than the previous drive's target.
+                        driveTarget = ""
 
                     Else
-                        If regbootdrive_code = 0 And drivestr = 1 Then
+                        If regbootdrive_code = 0 And driveCount = 1 Then
                             targetsListView.Enabled = False
                         End If
                     End If
