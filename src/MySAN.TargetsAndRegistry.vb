@@ -12,43 +12,41 @@ Partial Friend Class MySAN
 	
     Private Sub targetsListView_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles targetsListView.MouseDown
         Dim access_check As Boolean
-        Dim current_Initiator As Integer
-        Dim itemlength As Integer
+        Dim driveCompare As Integer
+        Dim rowCount As Integer
 
-        itemlength = sender.Items.count
-        If itemlength = 0 Then
+        rowCount = sender.Items.count
+        If rowCount = 0 Then
         Else
             hostDropDown.Text = "None"
             Dim assignedTarget As String
             Dim equalcheck As Boolean
             Dim initiatoroffset As Integer
             Dim Target_InitsParts() As String
-            Dim Target_InitsWildCard() As String
-            Dim likesplit() As String
-            Dim totaltargets As Integer
-            Dim target_name As String
-            Dim Targetsforasingleline() As String
-            Dim targettext As String
+            Dim Session_values() As String
+            Dim lineParts() As String
+            Dim iqn_hostname As String
+            Dim initiators_array() As String
+            Dim host_name_temp As String
             Dim wholeline As String
             Dim lastinitiator As Integer
-            Dim wordspliter() As String
-            Dim unitnumber As Integer
+            Dim entryParts() As String
+            Dim nameLength As Integer
 
             Dim targetfound As Boolean
             targetfound = False
             hostDropDown.Enabled = False
-            Dim dropdownmatch As String
+            Dim targetDriveNameString As String
             ' An empty fourth column marks a target that can be added but not removed, and a
             ' filled one the reverse.
             ' Mono raises MouseDown before it focuses the clicked row; Windows has focused it already.
             If targetsListView.GetItemAt(e.X, e.Y) IsNot Nothing Then targetsListView.FocusedItem = targetsListView.GetItemAt(e.X, e.Y)
             ' A press below the rows before any row was focused leaves the buttons as they are.
             If targetsListView.FocusedItem Is Nothing Then Exit Sub
-            dropdownmatch = targetsListView.FocusedItem.SubItems(3).Text
-            Dim targetchecking As String
-            Dim targetlength As Integer
-            targetlength = Len(dropdownmatch)
-            If targetlength = 0 Then
+            targetDriveNameString = targetsListView.FocusedItem.SubItems(3).Text
+            Dim targetNameLength As Integer
+            targetNameLength = Len(targetDriveNameString)
+            If targetNameLength = 0 Then
                 targetAddButton.Enabled = True
                 targetRemoveButton.Enabled = False
                 hostDropDown.Enabled = False
@@ -75,25 +73,23 @@ Partial Friend Class MySAN
                         ' i restarts at 0 for each line because it indexes that line's comma
                         ' parts.
                         i = 0
-                        targetchecking = LineInput(1)
-                        wholeline = targetchecking
-                        likesplit = SplitTbl(wholeline, "=")
+                        wholeline = LineInput(1)
+                        lineParts = SplitTbl(wholeline, "=")
                         ' With three parts, as in "a=b=c", itemcount is 3 and index 1 takes "b",
                         ' the part before the last '='.
-                        totaltargets = itemcount
                         ' A blank line, or one without '=', names no host.
                         If itemcount < 2 Then Continue Do
-                        targettext = likesplit(itemcount - 2)
-                        Targetsforasingleline = SplitTbl(targettext, ":")
+                        host_name_temp = lineParts(itemcount - 2)
+                        initiators_array = SplitTbl(host_name_temp, ":")
 
-                        ' The target name is the last ':' part of that text; itemcount now
+                        ' The host name is the last ':' part of that text; itemcount now
                         ' reflects the ':' split.
-                        target_name = Targetsforasingleline(itemcount - 1)
+                        iqn_hostname = initiators_array(itemcount - 1)
                         ' When nameOK rejects the name, its first character is dropped, so a
                         ' 6-character name keeps its last 5, trimmed.
-                        If Not nameOK(target_name) Then
-                            unitnumber = Len(target_name)
-                            target_name = Trim(VB.Right(target_name, unitnumber - 1))
+                        If Not nameOK(iqn_hostname) Then
+                            nameLength = Len(iqn_hostname)
+                            iqn_hostname = Trim(VB.Right(iqn_hostname, nameLength - 1))
                         End If
 
                         ' itemcount is cleared before the comma split so that the count read next
@@ -109,39 +105,39 @@ Partial Friend Class MySAN
                             initiatoroffset = 0
                             equalcheck = equal_check(Target_InitsParts(i))
                             If equalcheck = True Then
-                                wordspliter = SplitTbl(Target_InitsParts(i), "=")
+                                entryParts = SplitTbl(Target_InitsParts(i), "=")
                                 itemcount2 = itemcount - 1
                                 ' itemcount2 of 1 means the entry had exactly one '='; its last
                                 ' character is compared with the target letter.
                                 If itemcount2 = 1 Then
-                                    current_Initiator = StrComp(assignedTarget, Trim(VB.Right(wordspliter(1), 1)), CompareMethod.Text)
-                                    If current_Initiator = 0 Then
-                                        If Not nameOK(target_name) Then
-                                            unitnumber = Len(target_name)
-                                            hostDropDown.Text = Trim(VB.Right(target_name, unitnumber - 1))
+                                    driveCompare = StrComp(assignedTarget, Trim(VB.Right(entryParts(1), 1)), CompareMethod.Text)
+                                    If driveCompare = 0 Then
+                                        If Not nameOK(iqn_hostname) Then
+                                            nameLength = Len(iqn_hostname)
+                                            hostDropDown.Text = Trim(VB.Right(iqn_hostname, nameLength - 1))
                                             targetfound = True
                                         Else
                                             hostDropDown.Text = ""
-                                            hostDropDown.ValueMember = target_name
-                                            hostDropDown.Text = target_name
+                                            hostDropDown.ValueMember = iqn_hostname
+                                            hostDropDown.Text = iqn_hostname
                                             targetfound = True
                                         End If
                                         targetfound = True
                                     End If
                                 ElseIf itemcount2 > 1 Then
-                                    access_check = blockdiv_check(wordspliter(itemcount2))
+                                    access_check = blockdiv_check(entryParts(itemcount2))
                                     If access_check = True Then
-                                        current_Initiator = StrComp(assignedTarget, Trim(VB.Right(wordspliter(itemcount2), 1)), CompareMethod.Text)
-                                        If current_Initiator = 0 Then
-                                            Target_InitsWildCard = SplitTbl(wordspliter(itemcount2 - 1), ":")
+                                        driveCompare = StrComp(assignedTarget, Trim(VB.Right(entryParts(itemcount2), 1)), CompareMethod.Text)
+                                        If driveCompare = 0 Then
+                                            Session_values = SplitTbl(entryParts(itemcount2 - 1), ":")
                                             itemcount3 = itemcount - 1
-                                            If Not nameOK(target_name) Then
-                                                unitnumber = Len(target_name)
-                                                hostDropDown.Text = Trim(VB.Right(target_name, unitnumber - 1))
-                                                hostDropDown.Text = target_name
+                                            If Not nameOK(iqn_hostname) Then
+                                                nameLength = Len(iqn_hostname)
+                                                hostDropDown.Text = Trim(VB.Right(iqn_hostname, nameLength - 1))
+                                                hostDropDown.Text = iqn_hostname
                                             Else
-                                                hostDropDown.Text = Target_InitsWildCard(itemcount3)
-                                                hostDropDown.Text = target_name
+                                                hostDropDown.Text = Session_values(itemcount3)
+                                                hostDropDown.Text = iqn_hostname
                                             End If
                                             targetfound = True
                                         Else
@@ -153,36 +149,36 @@ Partial Friend Class MySAN
                                 End If
                             Else
                                 ' An entry without '=' is matched by its last character alone.
-                                current_Initiator = StrComp(assignedTarget, Trim(VB.Right(Target_InitsParts(i), 1)), CompareMethod.Text)
-                                If current_Initiator = 0 Then
+                                driveCompare = StrComp(assignedTarget, Trim(VB.Right(Target_InitsParts(i), 1)), CompareMethod.Text)
+                                If driveCompare = 0 Then
 
-                                    hostDropDown.Text = target_name
+                                    hostDropDown.Text = iqn_hostname
                                     targetfound = True
                                     initiatoroffset = initiatoroffset + 1
                                     ' After a match, the name is taken from the comma part just
                                     ' before the matched one.
-                                    wordspliter = SplitTbl(Target_InitsParts(i - initiatoroffset), "=")
+                                    entryParts = SplitTbl(Target_InitsParts(i - initiatoroffset), "=")
                                     itemcount3 = itemcount - 1
                                     If itemcount3 = 1 Then
-                                        If Not nameOK(target_name) Then
-                                            unitnumber = Len(target_name)
-                                            hostDropDown.Text = Trim(VB.Right(target_name, unitnumber - 1))
-                                            hostDropDown.Text = target_name
+                                        If Not nameOK(iqn_hostname) Then
+                                            nameLength = Len(iqn_hostname)
+                                            hostDropDown.Text = Trim(VB.Right(iqn_hostname, nameLength - 1))
+                                            hostDropDown.Text = iqn_hostname
                                         Else
-                                            hostDropDown.Text = wordspliter(0)
-                                            hostDropDown.Text = target_name
+                                            hostDropDown.Text = entryParts(0)
+                                            hostDropDown.Text = iqn_hostname
                                         End If
                                         targetfound = True
                                     ElseIf itemcount3 > 1 Then
-                                        Target_InitsWildCard = SplitTbl(wordspliter(itemcount3 - 1), ":")
-                                        If Not nameOK(target_name) Then
-                                            unitnumber = Len(target_name)
-                                            hostDropDown.Text = Trim(VB.Right(Target_InitsWildCard(itemcount - 1), unitnumber - 1))
-                                            hostDropDown.Text = Trim(VB.Right(target_name, unitnumber - 1))
-                                            hostDropDown.Text = target_name
+                                        Session_values = SplitTbl(entryParts(itemcount3 - 1), ":")
+                                        If Not nameOK(iqn_hostname) Then
+                                            nameLength = Len(iqn_hostname)
+                                            hostDropDown.Text = Trim(VB.Right(Session_values(itemcount - 1), nameLength - 1))
+                                            hostDropDown.Text = Trim(VB.Right(iqn_hostname, nameLength - 1))
+                                            hostDropDown.Text = iqn_hostname
                                         Else
-                                            hostDropDown.Text = Target_InitsWildCard(itemcount - 1)
-                                            hostDropDown.Text = target_name
+                                            hostDropDown.Text = Session_values(itemcount - 1)
+                                            hostDropDown.Text = iqn_hostname
                                         End If
                                         targetfound = True
                                     End If

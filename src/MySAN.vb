@@ -449,8 +449,8 @@ L0:
 		Const compare_method As CompareMethod = CompareMethod.Text
 		' eventSender is late-bound under Option Strict Off. KeyPress and KeyUp pass
 		' targetsListView so that it has Items.
-		Dim numberof_adapters As Integer = eventSender.Items.count
-		If numberof_adapters = 0 Then
+		Dim rowCount As Integer = eventSender.Items.count
+		If rowCount = 0 Then
 			Exit Sub
 		End If
 		' With no row focused, as after a press below the rows, there is no drive to show.
@@ -458,13 +458,12 @@ L0:
 
 		hostDropDown.Text = "None"
 		Dim targetDriveNameString As String
-		Dim Number_of_targetdrives As Long
+		Dim targetNameLength As Long
 		Dim TargetHostMatch As Boolean = False
 		Dim initiators_array() As String
 		Dim iqn_hostname, getnimbusdrive, host_name_temp As String
 		Dim authentication_array() As String
 		Dim firstset() As String
-		Dim hostname_subitems As Integer
 		Dim count_CHAP As Integer
 		Dim connection As String
 		Dim last_item As Integer
@@ -474,8 +473,8 @@ L0:
 		' This needs a focused row with at least 4 sub-items. An empty column 3 means the drive
 		' has no target yet, so only Add is enabled.
 		targetDriveNameString = targetsListView.FocusedItem.SubItems(3).Text
-		Number_of_targetdrives = Len(targetDriveNameString)
-		If Number_of_targetdrives = 0 Then
+		targetNameLength = Len(targetDriveNameString)
+		If targetNameLength = 0 Then
 			targetAddButton.Enabled = True
 			targetRemoveButton.Enabled = False
 			hostDropDown.Enabled = False
@@ -509,7 +508,6 @@ L0:
 					' The indexes below use itemcount as the piece count of the SplitTbl call just
 					' before them. No other SplitTbl call may come between that call and the index
 					' that depends on it.
-					hostname_subitems = itemcount
 					'--------------------------------------------------------------------------------------------
 					'Adding the ability of reading IQN as well as IP address.
 					'--------------------------------------------------------------------------------------------
