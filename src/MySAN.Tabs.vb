@@ -783,7 +783,7 @@ reports_error:
 		Dim lpSecurityAttributes, dwOutBufferSize As Integer
 		
 		'Opens the drive to obtain the driver
-		hFile = CreateFile("\\.\" & UCase(sDrive), &HC0000000, FILE_SHARE_READ Or FILE_SHARE_WRITE, lpSecurityAttributes, OPEN_EXISTING, 0, lpSecurityAttributes)
+		hFile = CreateFile("\\.\" & UCase(sDrive), GENERIC_READ Or GENERIC_WRITE, FILE_SHARE_READ Or FILE_SHARE_WRITE, lpSecurityAttributes, OPEN_EXISTING, 0, lpSecurityAttributes)
 		' GetMediaType stays 0 when the device cannot be opened or the request fails.
 		If hFile <> INVALID_HANDLE_VALUE Then
 			

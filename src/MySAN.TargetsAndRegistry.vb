@@ -439,8 +439,8 @@ Partial Friend Class MySAN
         regbitcheck = RegistryReadMysan()
 
 
-        ' Access mask 1 is KEY_QUERY_VALUE, which is all RegQueryValueEx needs.
-        hKeyValue = RegOpen(RegKey, 1)
+        ' KEY_QUERY_VALUE is all RegQueryValueEx needs.
+        hKeyValue = RegOpen(RegKey, KEY_QUERY_VALUE)
 
 
         SubKeyValue = RegKeyGetPart(RegKey, 3)
@@ -456,8 +456,7 @@ Partial Friend Class MySAN
         Else
 
 
-            ' Types 1 and 2 are REG_SZ and REG_EXPAND_SZ; 3 and 4 are REG_BINARY and REG_DWORD.
-            If lType = 1 Or lType = 2 Then
+            If lType = REG_SZ Or lType = REG_EXPAND_SZ Then
 
 
                 ' The buffer is pre-filled to cbData characters so the second query has room to
@@ -466,7 +465,7 @@ Partial Friend Class MySAN
 
 
                 Result = RegQueryValueEx(hKeyValue, SubKeyValue, 0, 0, regstring, cbData)
-            ElseIf lType = 3 Or lType = 4 Then
+            ElseIf lType = REG_BINARY Or lType = REG_DWORD Then
 
 
                 Result = RegQueryValueEx(hKeyValue, SubKeyValue, 0, 0, LongData, cbData)
@@ -485,7 +484,7 @@ Partial Friend Class MySAN
                 RegClose(hKeyValue)
 
 
-                If lType = 1 Or lType = 2 Then
+                If lType = REG_SZ Or lType = REG_EXPAND_SZ Then
 
                     ' A zero size yields an empty string rather than a negative Left length.
                     If cbData = 0 Then
@@ -496,7 +495,7 @@ Partial Friend Class MySAN
                         ' stored "abc" gives cbData 4 and returns "abc".
                         RegRead = VB.Left(regstring, cbData - 1)
                     End If
-                ElseIf lType = 3 Or lType = 4 Then
+                ElseIf lType = REG_BINARY Or lType = REG_DWORD Then
                     RegRead = LongData
                 End If
             End If

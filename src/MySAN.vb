@@ -253,7 +253,7 @@ L0:
 		Dim pIPInfo As MySAN.IPInterfaceInfo
 		Dim pIPInfobuffer() As Byte
 		GetInterfaceInfo(Nothing, buffer_size)
-		If Not errors = 0 And Not errors = 111 Then
+		If Not errors = 0 And Not errors = IPConfigConst.ERROR_BUFFER_OVERFLOW Then
 			MsgBox("Error invoking GetInterfaceInfo()  : " & errors)
 			Exit Sub
 		End If
@@ -283,10 +283,10 @@ L0:
 		Dim netname_String(num_Adapters) As String
 		Dim net_hostname_match(num_Adapters) As String
 
-		' A query with a Nothing buffer only reports the needed size. 111 (ERROR_BUFFER_OVERFLOW)
-		' is the expected reply and is not treated as a failure.
+		' A query with a Nothing buffer only reports the needed size.
+		' ERROR_BUFFER_OVERFLOW is the expected reply and is not treated as a failure.
 		errors = GetNetworkParams(Nothing, buffer_size)
-		If Not errors = 0 And Not errors = 111 Then
+		If Not errors = 0 And Not errors = IPConfigConst.ERROR_BUFFER_OVERFLOW Then
 			MsgBox("Error invoking GetNetworkParams() : " & errors)
 			Exit Sub
 		End If
@@ -306,7 +306,7 @@ L0:
 		Loop
 		buffer_size = 0
 		errors = GetAdaptersInfo(Nothing, buffer_size)
-		If Not errors = 0 And Not errors = 111 Then
+		If Not errors = 0 And Not errors = IPConfigConst.ERROR_BUFFER_OVERFLOW Then
 			MsgBox("GetAdaptersInfo failed with error : " & errors)
 			Exit Sub
 		Else
@@ -322,20 +322,20 @@ L0:
 		nextPointer = New IntPtr()
 		Do
 			Select Case networkInfo.Type
-				Case 6 ' MIB_IF_TYPE_ETHERNET
+				Case IPAdapterTypes.MIB_IF_TYPE_ETHERNET
 					used_for_pppfacts = True
 
-				Case 9 ' MIB_IF_TYPE_TOKENRING
+				Case IPAdapterTypes.MIB_IF_TYPE_TOKENRING
 
-				Case 15 ' MIB_IF_TYPE_FDDI
+				Case IPAdapterTypes.MIB_IF_TYPE_FDDI
 
-				Case 23 ' MIB_IF_TYPE_PPP
+				Case IPAdapterTypes.MIB_IF_TYPE_PPP
 
-				Case 24 ' MIB_IF_TYPE_LOOPBACK
+				Case IPAdapterTypes.MIB_IF_TYPE_LOOPBACK
 
-				Case 28 ' MIB_IF_TYPE_SLIP
+				Case IPAdapterTypes.MIB_IF_TYPE_SLIP
 
-				Case 1 ' Unkown not implemented
+				Case IPAdapterTypes.MIB_IF_TYPE_OTHER ' not implemented
 			End Select
 
 			' The adapter's connection subkey holds the "Name" value that RegistryReadAdapter
@@ -683,8 +683,7 @@ L0:
 		Dim KeyCode As Integer = e.KeyValue
 		Select Case KeyCode
 			' KeyUp runs after the focus has moved, so the click logic sees the newly focused row.
-			Case 38, 40, 35, 36, 34, 33
-				'Up, down; end, home; page up, page down;
+			Case Keys.Up, Keys.Down, Keys.End, Keys.Home, Keys.PageDown, Keys.PageUp
 				targetsListView_Click(targetsListView, New System.EventArgs())
 		End Select
 	End Sub

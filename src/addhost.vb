@@ -107,7 +107,7 @@ Friend Class AddHost
         ' Accepts 1 to 16 allowed characters. Uppercase already fails the character test, so the
         ' "NONE" test catches "none".
         If name_len > 16 Or name_len < 1 Or Alphanumeric = False Or UCase(hostNameText.Text) = "NONE" Then
-            MsgBox("The name entered contains invalid characters or is too long.", 0, "Invalid Name")
+            MsgBox("The name entered contains invalid characters or is too long.", MsgBoxStyle.OkOnly, "Invalid Name")
             hostNameText.Text = ""
             hostNameText.Focus()
         Else
@@ -144,7 +144,7 @@ Friend Class AddHost
                         Activate()
                         hostNameText.Text = ""
                         hostNameText.Focus()
-                        MsgBox("Host name already exists. Please enter a new host name.", 48, "Duplicate Name")
+                        MsgBox("Host name already exists. Please enter a new host name.", MsgBoxStyle.Exclamation, "Duplicate Name")
                         hostNameText.Text = ""
                         hostNameText.Focus()
                     End If
