@@ -213,8 +213,8 @@ Module Module4
 
                                 ' Lease times are seconds counted from the Unix epoch, so 86400
                                 ' gives one day after it.
-                                DateLObtained = DateAdd(Microsoft.VisualBasic.DateInterval.Second, CInt(CurrInfo.LeaseObtained), #1/1/1970#)
-                                DateLObtained = DateAdd(Microsoft.VisualBasic.DateInterval.Second, CInt(CurrInfo.LeaseExpires), #1/1/1970#)
+                                DateLObtained = DateAdd(Microsoft.VisualBasic.DateInterval.Second, CurrInfo.LeaseObtained, #1/1/1970#)
+                                DateLObtained = DateAdd(Microsoft.VisualBasic.DateInterval.Second, CurrInfo.LeaseExpires, #1/1/1970#)
 
                                 ' The loop ends when the adapter's Next pointer is zero.
                                 Adapter = CurrInfo.Next_Renamed

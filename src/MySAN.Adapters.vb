@@ -330,8 +330,6 @@ exit1:
         glvar = index
         AdapterListView.Items(index).Selected = False
         j = 0
-        Dim MysanListView As ListView = CType(sender, ListView)
-        Dim itemindex As Integer = MysanListView.FocusedItem.Index
 
         ' The flag is set before each change and cleared after it. If Checked was already False,
         ' no event fires to clear the flag, so it must be cleared here.
@@ -345,7 +343,6 @@ exit1:
 
         Dim current_index As Int32
         current_index = AdapterListView.FocusedItem.Index
-        Dim ipaddress = AdapterListView.Items(current_index).SubItems(2).Text
         ' Rows showing these two texts cannot be chosen, and the Settings button stays off.
         If AdapterListView.Items(current_index).SubItems(2).Text = "DHCP enabled" Or AdapterListView.Items(current_index).SubItems(2).Text = "Network Unplugged" Then
             AdapterListView.Items(current_index).Selected = False

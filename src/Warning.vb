@@ -213,7 +213,7 @@ Friend Class Warning
                 hWriteKey = RegBase.CreateSubKey(SubKeyName)
             End If
 
-            hWriteKey.SetValue(ValueName, CType(Value, Int32))
+            hWriteKey.SetValue(ValueName, Value)
             hWriteKey.Close()
 
             Return True
@@ -315,7 +315,7 @@ Friend Class Warning
         ' shell starts again.
         processList = System.Diagnostics.Process.GetProcessesByName("Explorer")
         For number = 0 To processList.Length - 1
-            searchedProcess = CType(processList.GetValue(number), System.Diagnostics.Process)
+            searchedProcess = processList(number)
             searchedProcess.Kill()
         Next
 
