@@ -366,9 +366,7 @@ exit1:
 
         FileOpen(2, mysanRegistryValue & "\mysan.conf", OpenMode.Input, , OpenShare.Default)
         Do While (Not EOF(2))
-            Dim in_the_array As Object
-            in_the_array = LineInput(2)
-            mysanstring(Z) = in_the_array
+            mysanstring(Z) = LineInput(2)
             Z = Z + 1
         Loop
         FileClose(2)
@@ -456,9 +454,7 @@ errcallexit:
         mysan_loop = 0
         FileOpen(2, mysanRegistryValue & "\mysan.conf", OpenMode.Input, , OpenShare.Default)
         Do While (Not EOF(2))
-            Dim in_the_array As Object
-            in_the_array = LineInput(2)
-            mysanstring(mysan_loop) = in_the_array
+            mysanstring(mysan_loop) = LineInput(2)
             mysan_loop = mysan_loop + 1
         Loop
         FileClose(2)

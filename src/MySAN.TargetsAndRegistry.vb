@@ -293,20 +293,16 @@ Partial Friend Class MySAN
     Public Sub checking_target()
         Dim targetcheck As Object
         Dim targetfile() As String
-        Dim targetindex As Object
-        Dim line As Object
         Dim linecheck As String
 
         FileOpen(1, mysanRegistryValue & "\targets.conf", OpenMode.Input)
         ' Cleared once before the scan; the last line that holds text decides.
         targets_found = False
         Do While Not EOF(1)
-            line = LineInput(1)
-            linecheck = line
+            linecheck = LineInput(1)
             If Len(linecheck) > 0 Then
                 If equal_check(linecheck) Then
                     targetfile = SplitTbl(linecheck, "=")
-                    targetindex = itemcount - 1
                     ' Only the first eight characters of the text after the first '=' are compared
                     ' with "BLOCKDEV", ignoring case.
                     targetcheck = StrComp(Trim(VB.Left(targetfile(1), 8)), "BLOCKDEV", CompareMethod.Text)
@@ -515,15 +511,13 @@ Partial Friend Class MySAN
         Dim serverpart() As String
         Dim serverIPfound As Short
         Dim serverIPitems As Short
-        Dim currentitem As Object
 
         serverIPfound = 0
         On Error GoTo set_adapter_list_ip_error
         mysanRegistryValue = RegistryReadMysan()
         FileOpen(2, mysanRegistryValue & "\mysan.conf", OpenMode.Input)
         Do While Not EOF(2)
-            currentitem = LineInput(2)
-            mysanstring(serverIPfound) = currentitem
+            mysanstring(serverIPfound) = LineInput(2)
             serverIPfound = serverIPfound + 1
         Loop
         FileClose(2)

@@ -7,12 +7,8 @@ Public Class accesscontrolwarning
 
 
     Private Sub CancelButton_Renamed_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles CancelButton_Renamed.Click
-        Dim selection As String
-        selection = MySAN.hostDropDown.Text
         Me.Visible = False
-        Dim Previous As String
-        Previous = MySAN.previouslyAssignedHost
-        MySAN.hostDropDown.Text = Previous
+        MySAN.hostDropDown.Text = MySAN.previouslyAssignedHost
         MySAN.Enabled = True
         MySAN.Refresh()
         MySAN.Activate()
@@ -34,13 +30,9 @@ Public Class accesscontrolwarning
     ''' Closing the window puts back the previous host, the same as Cancel.
     ''' </summary>
     Private Sub accesscontrolwarning_FormClosing(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
-        Dim selection1 As String
-        selection1 = MySAN.hostDropDown.Text
         VB6.SetDefault(OKButton, False)
         Me.Visible = False
-        Dim Previous As String
-        Previous = MySAN.previouslyAssignedHost
-        MySAN.hostDropDown.Text = Previous
+        MySAN.hostDropDown.Text = MySAN.previouslyAssignedHost
         MySAN.Enabled = True
         MySAN.Refresh()
         MySAN.Activate()
