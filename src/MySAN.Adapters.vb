@@ -327,7 +327,7 @@ exit1:
 
         Dim index As Integer
         index = sender.focuseditem.index
-        glvar = index
+        selectedAdapterIndex = index
         AdapterListView.Items(index).Selected = False
         j = 0
 
@@ -424,7 +424,7 @@ errcallexit:
         count = sender.Items.count
         If count = 0 Then Exit Sub
         Dim index As Integer = e.Item.Index
-        glvar = index
+        selectedAdapterIndex = index
         ipaddress = ""
         ipaddress = AdapterListView.Items(index).SubItems(2).Text
 

@@ -78,13 +78,12 @@ Partial Friend Class MySAN
     Private Const DRIVE_CDROM As Integer = 5
     Private Const DRIVE_RAMDISK As Integer = 6
     Private Const LB_SETTABSTOPS As Short = &H192
-    Public glvar As Integer
+    Public selectedAdapterIndex As Integer
     Public previouslyAssignedHost As String
     Private i As Short
     Private ITEM_count As Integer
     Private GlobalAdapterCheckVariable As Boolean = True
     Private GlobalCheckEnableVariable As Boolean = True
-    Private selectedAdapterIndex As Integer = 0
     Private mysan_loop As Integer
     Private array_count As Integer
     Private hostviewchange As Boolean

@@ -75,7 +75,7 @@ Partial Friend Class MySAN
             LANEnable = True
             VerbName = "P&roperties"
             DisableVerb = "Disa&ble"
-            ConnectionName = AdapterListView.Items(glvar).SubItems(1).Text
+            ConnectionName = AdapterListView.Items(selectedAdapterIndex).SubItems(1).Text
             Index = AdapterListView.FocusedItem.Index
             Count = 1
 
