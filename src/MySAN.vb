@@ -280,8 +280,8 @@ L0:
 		Dim netadaptername_final(num_Adapters) As String
 		Dim netadaptername_temp As String
 		Dim registryname_buf(num_Adapters) As String
-		Dim netname_String(num_Adapters) As String
-		Dim net_hostname_match(num_Adapters) As String
+		Dim ipaddress_buf(num_Adapters) As String
+		Dim ipaddress_final(num_Adapters) As String
 
 		' A query with a Nothing buffer only reports the needed size.
 		' ERROR_BUFFER_OVERFLOW is the expected reply and is not treated as a failure.
@@ -373,7 +373,7 @@ L0:
 			' list.
 			If dhcpEnabled = False Then
 				registryname_buf(count) = adaptername
-				netname_String(count) = ipAddress
+				ipaddress_buf(count) = ipAddress
 				count = count + 1
 			End If
 		Loop While (nextPointer.ToInt32 <> 0)
@@ -402,7 +402,7 @@ L0:
 		For i = 0 To count - 1
 			For temp_next_adap_int = 0 To count - 1
 				If netadaptername_final(i) = registryname_buf(temp_next_adap_int) Then
-					net_hostname_match(i) = netname_String(temp_next_adap_int)
+					ipaddress_final(i) = ipaddress_buf(temp_next_adap_int)
 				End If
 			Next
 		Next i
@@ -411,7 +411,7 @@ L0:
 			' Column 0 stays empty. The name goes in sub-item 1 and the address in sub-item 2.
 			AdapterListView.Items.Insert(i, "")
 			GlobalAdapterCheckVariable = False
-			If net_hostname_match(i) = "DHCP enabled" Then
+			If ipaddress_final(i) = "DHCP enabled" Then
 
 			Else
 
@@ -428,11 +428,11 @@ L0:
 
 				If AdapterListView.Items(i).SubItems.Count > 2 Then
 					GlobalAdapterCheckVariable = True
-					AdapterListView.Items(i).SubItems(2).Text = net_hostname_match(i)
+					AdapterListView.Items(i).SubItems(2).Text = ipaddress_final(i)
 					GlobalAdapterCheckVariable = False
 				Else
 					GlobalAdapterCheckVariable = True
-					AdapterListView.Items(i).SubItems.Insert(2, New System.Windows.Forms.ListViewItem.ListViewSubItem(Nothing, net_hostname_match(i)))
+					AdapterListView.Items(i).SubItems.Insert(2, New System.Windows.Forms.ListViewItem.ListViewSubItem(Nothing, ipaddress_final(i)))
 					GlobalAdapterCheckVariable = False
 
 				End If
