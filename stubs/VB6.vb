@@ -35,10 +35,6 @@ Namespace Microsoft.VisualBasic.Compatibility.VB6
             Return Y / TwipsPerPixel
         End Function
 
-        Public Function Format(ByVal Expression As Object, Optional ByVal Style As String = "") As String
-            Return Strings.Format(Expression, Style)
-        End Function
-
         Public Function CopyArray(ByVal SourceArray As Array) As Array
             Return CType(SourceArray.Clone(), Array)
         End Function
